@@ -1,7 +1,6 @@
 Imports System.Data
 Imports System.Data.OleDb
 Imports System.Data.SqlClient
-Imports System.Windows
 Imports System.Windows.Input
 
 Partial Module Basic

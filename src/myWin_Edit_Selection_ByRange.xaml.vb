@@ -1,5 +1,4 @@
 Imports System.Data
-Imports System.Windows.Media
 Imports System.Windows.Controls
 Imports AvalonDock
 Imports System.Windows.Input

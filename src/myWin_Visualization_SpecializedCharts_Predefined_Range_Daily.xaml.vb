@@ -1,7 +1,6 @@
 Imports System.Windows
 Imports System.Windows.Controls
 Imports System.Windows.Input
-Imports System.Windows.Media
 Imports System.Windows.Media.Imaging
 Imports System.Windows.Forms.Integration
 Imports System.Windows.Forms.DataVisualization.Charting
