@@ -15,6 +15,14 @@ Class Application
 
     Private Sub Application_Startup(ByVal sender As Object, ByVal e As System.Windows.StartupEventArgs) Handles Me.Startup
         TS_Editor.run.CheckLicense()
+
+        ' Not registered: the licence dialog is offered as soon as the main window is up.
+        If TS_Editor.run.isRegistered = False Then
+            Dispatcher.BeginInvoke(New Action(Sub()
+                                                  Dim Activation As New LicenseActivation With {.Owner = MainWindow}
+                                                  Activation.ShowDialog()
+                                              End Sub), Threading.DispatcherPriority.ApplicationIdle)
+        End If
     End Sub
 
 End Class

@@ -208,7 +208,8 @@ Partial Module Basic
 
     ' Show about
     Public Sub myApplication_About()
-        MessageBox.Show("Zobrezim about okno.")
+        Dim OknoInfo As New About
+        OknoInfo.ShowDialog()
         Dim myMainWindow As MainWindow = CType(Application.Current.MainWindow, MainWindow)
         myMainWindow.Log_Reload("OK", "Application.About")
     End Sub

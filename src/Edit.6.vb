@@ -263,6 +263,21 @@ Partial Module Edit
         Return OutputList
     End Function
 
+    ''' <summary>
+    ''' The text after "Edit.Convert" is the factor, read in invariant culture: "Edit.Convert.1000"
+    ''' multiplies every value by 1000 (m3 to litres), "Edit.Convert.0.001" the other way. Dates and
+    ''' empty values stay. With no readable factor the table comes back empty, so nothing is made.
+    ''' </summary>
+    Public Function Convertovac(ByVal Source As DataTable, ByVal Funkcia As String) As DataTable
+        Dim Result As DataTable = Source.Clone
+        Dim Factor As Decimal
+        If Not Decimal.TryParse(Funkcia.Substring(12).Trim("."c, "("c, ")"c, " "c), Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, Factor) Then Return Result
+        For Each Row As DataRow In Source.Rows
+            Result.Rows.Add(Row(0), If(IsDBNull(Row(1)), Row(1), Row(1) * Factor))
+        Next
+        Return Result
+    End Function
+
 #End Region
 
 End Module

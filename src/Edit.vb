@@ -1,5 +1,5 @@
 Imports TS_Editor.MyDataClass.MyProcessingClass
-Imports TS_Editor.MyDataClass.MyDocumentClass
+Imports TS_Editor.MyDataClass
 Imports TS_Editor.MyDataClass.MyFileClass
 Imports TS_Editor.MyDataClass.MyColumnClass
 Imports System.Data

@@ -488,4 +488,112 @@ Partial Public Class MainWindow
         RozdelovacFunkcii("Documents.Edit")
     End Sub
 
+    ''' <summary>
+    ''' The Window, Data and Documents buttons, the series-type menu and the chart buttons name in
+    ''' their Tag the RibbonCommand_* or Context_ZmenNa* method they run.
+    ''' </summary>
+    Private Sub RibbonCommand_Click(sender As Object, e As RoutedEventArgs)
+        CallByName(Me, sender.Tag, CallType.Method)
+    End Sub
+
+    ''' <summary>
+    ''' Each function item carries in its Tag its command key, a Case label of Basic.VybranaFunkcia.
+    ''' </summary>
+    Private Sub RibbonFunction_Click(sender As Object, e As RoutedEventArgs)
+        RozdelovacFunkcii(sender.Tag)
+    End Sub
+
+    ''' <summary>
+    ''' A picked gallery item sends its command key. The selection is cleared, so the same item
+    ''' can be picked again.
+    ''' </summary>
+    Private Sub RibbonGallery_SelectionChanged(sender As Object, e As RoutedPropertyChangedEventArgs(Of Object))
+        If IsNothing(e.NewValue) Then Exit Sub
+        sender.SelectedItem = Nothing
+        RozdelovacFunkcii(e.NewValue.Tag)
+    End Sub
+
+    ''' <summary>
+    ''' The chart tabs belong to the chart last double-clicked: another pane or document tab coming
+    ''' to the front, or a document tab closing, closes them.
+    ''' </summary>
+    Private Sub Documents_Change(sender As Object, e As EventArgs)
+        RibbonCommand_Window_CloseContextual()
+    End Sub
+
+    Private Sub FunctionsTree_Change(sender As Object, e As EventArgs)
+        RibbonCommand_Window_CloseContextual()
+    End Sub
+
+    Private Sub History_Change(sender As Object, e As EventArgs)
+        RibbonCommand_Window_CloseContextual()
+    End Sub
+
+    Private Sub Log_Change(sender As Object, e As EventArgs)
+        RibbonCommand_Window_CloseContextual()
+    End Sub
+
+    Private Sub proby_closing(sender As Object, e As System.ComponentModel.CancelEventArgs)
+        RibbonCommand_Window_CloseContextual()
+    End Sub
+
+    Private Sub proby_AktivneOknoChange(sender As Object, e As EventArgs)
+        RibbonCommand_Window_CloseContextual()
+    End Sub
+
+    Private Sub proby_Initialized(sender As Object, e As EventArgs)
+        RibbonCommand_Window_CloseContextual()
+    End Sub
+
+    ''' <summary>
+    ''' Lists the chart areas, axes, legends, series and titles of the attached chart in the chart
+    ''' tabs. The combo boxes that pick the element the tabs format start at the first one.
+    ''' </summary>
+    Public Sub NacitajGrafoveNastavenia()
+        Dim ch As Chart = My.Application.AttachedChart
+        Dim areas = ch.ChartAreas.Select(Function(a) a.Name).ToList
+        Dim legends = ch.Legends.Select(Function(l) l.Name).ToList
+        NaplnGaleriu(rb_ChartAreas_ComboBox_Gallery, rb_ChartAreas_ComboBox_Items, areas, True)
+        NaplnGaleriu(rb_ChartArea_AlignWith_Gallery, rb_ChartArea_AlignWith_GalleryCategory, areas, False)
+        NaplnGaleriu(rb_ChartAreas_Axis_ComboBox_Gallery, rb_ChartAreas_Axis_ComboBox_Items, areas, True)
+        NaplnGaleriu(rb_ChartAreas_Axis2_ComboBox_Gallery, rb_ChartAreas_Axis2_ComboBox_Items, [Enum].GetNames(GetType(AxisName)), True)
+        NaplnGaleriu(rb_Legends_ComboBox_Gallery, rb_Legends_ComboBox_Items, legends, True)
+        NaplnGaleriu(rb_Legends_AlignWith_Gallery, rb_Legends_AlignWith_GalleryCategory, areas, False)
+        NaplnGaleriu(rb_Series_ComboBox_Gallery, rb_Series_ComboBox_Items, ch.Series.Select(Function(s) s.Name), True)
+        NaplnGaleriu(rb_Series_ChartArea_ComboBox_Gallery, rb_Series_ChartArea_ComboBox_Items, areas, False)
+        NaplnGaleriu(rb_Series_Gallery_InLegend, rb_Series_Gallery_InLegend_Items, legends, False)
+        NaplnGaleriu(rb_Titles_ComboBox_Gallery, rb_Titles_ComboBox_Items, ch.Titles.Select(Function(t) t.Name), True)
+        NaplnGaleriu(rb_Titles_Gallery_ChartArea, rb_Titles_Gallery_ChartArea_Items, areas, False)
+    End Sub
+
+    Private Sub NaplnGaleriu(gallery As RibbonGallery, category As RibbonGalleryCategory, names As IEnumerable(Of String), selectFirst As Boolean)
+        category.Items.Clear()
+        For Each name As String In names
+            category.Items.Add(name)
+        Next
+        If selectFirst Then gallery.SelectedItem = names.FirstOrDefault
+    End Sub
+
+    ''' <summary>
+    ''' The axis picked in the Axis tab: its chart area and axis combo boxes. Nothing while no chart
+    ''' is attached or nothing is picked. MyGetLegend and MyGetTitle do the same for their tabs.
+    ''' </summary>
+    Public Function MyGetAxis() As Axis
+        Dim ch As Chart = My.Application.AttachedChart
+        If IsNothing(ch) OrElse IsNothing(rb_ChartAreas_Axis_ComboBox_Gallery.SelectedItem) OrElse IsNothing(rb_ChartAreas_Axis2_ComboBox_Gallery.SelectedItem) Then Return Nothing
+        Return ch.ChartAreas(CStr(rb_ChartAreas_Axis_ComboBox_Gallery.SelectedItem)).Axes(CInt([Enum].Parse(GetType(AxisName), rb_ChartAreas_Axis2_ComboBox_Gallery.SelectedItem)))
+    End Function
+
+    Public Function MyGetLegend() As Legend
+        Dim ch As Chart = My.Application.AttachedChart
+        If IsNothing(ch) OrElse IsNothing(rb_Legends_ComboBox_Gallery.SelectedItem) Then Return Nothing
+        Return ch.Legends(CStr(rb_Legends_ComboBox_Gallery.SelectedItem))
+    End Function
+
+    Public Function MyGetTitle() As Charting.Title
+        Dim ch As Chart = My.Application.AttachedChart
+        If IsNothing(ch) OrElse IsNothing(rb_Titles_ComboBox_Gallery.SelectedItem) Then Return Nothing
+        Return ch.Titles(CStr(rb_Titles_ComboBox_Gallery.SelectedItem))
+    End Function
+
 End Class

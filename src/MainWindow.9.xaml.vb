@@ -59,7 +59,7 @@ Partial Public Class MainWindow
                     ' The result is held as its numeric text and compared against OK, which equals
                     ' 1. The String variable and the mixed comparison compile only with Option
                     ' Strict Off.
-                    If result = DialogResult.OK Then
+                    If result = Forms.DialogResult.OK Then
                         tit.Font = dlg.Font
                     End If
 
@@ -93,7 +93,7 @@ Partial Public Class MainWindow
                 'if user press cancel then result is 2 else is 1
                 Dim result As String = dlg.ShowDialog()
 
-                If result = DialogResult.OK Then
+                If result = Forms.DialogResult.OK Then
                     tit.ForeColor = dlg.Color
                 End If
             End If
@@ -514,7 +514,7 @@ Partial Public Class MainWindow
                 'if user press cancel then result is 2 else is 1
                 Dim result As String = dlg.ShowDialog()
 
-                If result = DialogResult.OK Then
+                If result = Forms.DialogResult.OK Then
                     tit.BackColor = dlg.Color
                 End If
             End If
@@ -543,7 +543,7 @@ Partial Public Class MainWindow
                 'if user press cancel then result is 2 else is 1
                 Dim result As String = dlg.ShowDialog()
 
-                If result = DialogResult.OK Then
+                If result = Forms.DialogResult.OK Then
                     tit.BackSecondaryColor = dlg.Color
                 End If
             End If

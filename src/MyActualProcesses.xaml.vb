@@ -18,6 +18,7 @@ Public Class MyActualProcesses
 
     Private Sub Context_DeleteHistory()
         My.Application.ProcessingHistory.Clear()
+        Reload()
     End Sub
 
 End Class

@@ -183,6 +183,8 @@ Public Class MyDataClass
 
             m_Document = Document
         End Sub
+        Public Sub New()
+        End Sub
     End Class
     Public Class MyProcessingClass
         Private m_FunctionID As Integer

@@ -66,6 +66,30 @@ Partial Public Class MyFunctions
 
 #Region " Functions Tab "
 
+    Public Sub LoadAutocomplete()
+        myAutoComplete.ItemsSource = CommandKeys()
+    End Sub
+
+    ''' <summary>
+    ''' The command keys of Functions.xml (the data of FunctionTree): for every Node without
+    ''' sub-nodes, the names below the root joined by dots with spaces removed, as
+    ''' FunctionTree_SelectedItemChanged builds them.
+    ''' </summary>
+    Public Shared Function CommandKeys() As List(Of String)
+        Dim keys As New List(Of String)
+        Dim doc As New Xml.XmlDocument
+        doc.Load(System.Windows.Application.GetResourceStream(New Uri("pack://application:,,,/Functions.xml")).Stream)
+
+        For Each command As Xml.XmlNode In doc.SelectNodes("//Node[not(Node)]")
+            Dim names As New List(Of String)
+            For Each name As Xml.XmlNode In command.SelectNodes("ancestor-or-self::Node[parent::Node]/Name")
+                names.Add(name.InnerText)
+            Next
+            keys.Add(String.Join(".", names).Replace(" ", ""))
+        Next
+        Return keys
+    End Function
+
     Private Sub btn_Code_Click(sender As Object, e As RoutedEventArgs) Handles btn_Code.Click
         If btn_Code.IsChecked = True Then
             myAutoComplete.Visibility = Windows.Visibility.Visible

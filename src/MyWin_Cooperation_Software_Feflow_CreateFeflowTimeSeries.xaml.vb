@@ -138,7 +138,7 @@ Public Class myWin_Cooperation_Software_Feflow_CreateFeflowTimeSeries
                 WriteToFile5.Dispose()
 
                 Dim TheApp As MainWindow = CType(Application.Current.MainWindow, MainWindow)
-                TheApp.Log_Reload("OK", "Visualization.SpecializedCharts.Dynamic")
+                TheApp.Log_Reload("OK", "Cooperation.Software.Feflow.CreateFeflowTimeSeries")
 
                 Me.Cursor = Input.Cursors.Arrow
                 If My.Application.FormAutoClose Then

@@ -9,7 +9,7 @@ Imports System.Windows.Forms.DataVisualization
 Imports System.Windows.Threading.Dispatcher
 Imports AvalonDock
 Imports System.Management
-Imports MyDataClass
+Imports TS_Editor.MyDataClass
 Imports System.ComponentModel
 Imports System.Net.WebRequestMethods
 Imports Microsoft.VisualBasic.FileIO
@@ -171,7 +171,7 @@ Public Class myWin_Edit_Delete_ByTimeFilter
         Next
         '--------------------
 
-        For i = 0 To EndingYear - StartingYear + 1
+        For i = 0 To EndingYear - StartingYear
             ListOfYears.Add(StartingYear + i)
         Next
 

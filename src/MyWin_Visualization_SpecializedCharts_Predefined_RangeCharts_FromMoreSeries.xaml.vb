@@ -286,7 +286,7 @@ Class MyWin_Visualization_SpecializedCharts_Predefined_RangeCharts_FromMoreSerie
                 AddHandler Dokument.IsActiveDocumentChanged, AddressOf mwPom.RibbonCommand_Window_CloseContextual
                 AddHandler Dokument.Initialized, AddressOf mwPom.RibbonCommand_Window_CloseContextual
 
-                mwPom.Log_Reload("OK", "Visualization.SpecializedCharts.Custom")
+                mwPom.Log_Reload("OK", "Visualization.SpecializedCharts.Predefined.RangeCharts.FromMoreDocuments")
 
                 Me.Cursor = Cursors.Arrow : If My.Application.FormAutoClose = True Then Me.Close()
             End If

@@ -975,7 +975,7 @@ Public Class MyWin_Visualization_SpecializedCharts_Predefined_RangeCharts_PartWi
 
          'Záznam o operácií do logov
 
-         Window.Log_Reload("OK", "Visualization.SpecializedCharts.Predefined.RangeCharts.PartWithLongTermRanges)")
+         Window.Log_Reload("OK", "Visualization.SpecializedCharts.Predefined.RangeCharts.PartWithLongTermRanges")
 
          'Definovanie kurzora
 

@@ -28,4 +28,8 @@ Partial Public Class ScriptWindow
         Me.Cursor = Cursors.Arrow
     End Sub
 
+    Private Sub LoadAutocomplete()
+        txt.ItemsSource = MyFunctions.CommandKeys()
+    End Sub
+
 End Class

@@ -13,6 +13,30 @@ Imports Microsoft.Windows.Controls.Ribbon
 Partial Public Class WindowContent
     Inherits System.Windows.Controls.UserControl
 
+    'Zobrazenie dokumentu s danym ID v tabulke a v grafe
+    Public Sub ZobrazData(ByVal DocumentID As Integer)
+        For i = 0 To My.Application.MyDocuments.Count - 1
+            If My.Application.MyDocuments(i).DocumentID = DocumentID Then
+                grd_Data.ItemsSource = My.Application.MyDocuments(i).Document.DefaultView
+
+                WF_Graph.Legends.Add("Main Legend")
+                WF_Graph.ChartAreas.Add("Main Area")
+                WF_Graph.ChartAreas(0).AxisX.MajorGrid.LineColor = Color.WhiteSmoke
+                WF_Graph.ChartAreas(0).AxisY.MajorGrid.LineColor = Color.WhiteSmoke
+
+                ' Monthly reports: Year, Jan..Dec, Annual; year rows, then Min, Avg and Max rows
+                If My.Application.MyDocuments(i).FromFunction Like "Statistic.Specialized.Reports.Monthly.*" Then
+                    DrawMonthlyReport(i)
+                ElseIf My.Application.MyDocuments(i).IsSeries Then
+                    DrawSimpleLinearChart(i)
+                Else
+                    DrawMultipleLinearChart(i)
+                End If
+                Exit For
+            End If
+        Next
+    End Sub
+
     'Vykreslenie jednoduchého spojitého grafu
     Public Sub DrawSimpleLinearChart(ByVal VybranyDokument As Integer)
         Try

@@ -6,36 +6,6 @@ Imports AvalonDock
 Partial Public Class WindowContent
     Inherits System.Windows.Controls.UserControl
 
-    Friend WithEvents myToolBar As System.Windows.Controls.ToolBar
-
-    Friend WithEvents TgBtn_VisibleTable As System.Windows.Controls.Primitives.ToggleButton
-
-    Friend WithEvents TgBtn_VisibleGraph As System.Windows.Controls.Primitives.ToggleButton
-
-    Friend WithEvents rb_Left As System.Windows.Controls.RadioButton
-
-    Friend WithEvents rb_Right As System.Windows.Controls.RadioButton
-
-    Friend WithEvents rb_Top As System.Windows.Controls.RadioButton
-
-    Friend WithEvents rb_Bottom As System.Windows.Controls.RadioButton
-
-    Friend WithEvents OrientationGrid As System.Windows.Controls.Grid
-
-    Friend WithEvents grd_Data As System.Windows.Controls.DataGrid
-
-    Friend WithEvents spl_Left As System.Windows.Controls.GridSplitter
-
-    Friend WithEvents spl_Right As System.Windows.Controls.GridSplitter
-
-    Friend WithEvents spl_Top As System.Windows.Controls.GridSplitter
-
-    Friend WithEvents spl_Bottom As System.Windows.Controls.GridSplitter
-
-    Friend WithEvents wfh_Graph As System.Windows.Forms.Integration.WindowsFormsHost
-
-    Friend WithEvents WF_Graph As System.Windows.Forms.DataVisualization.Charting.Chart
-
     Public Sub New()
         InitializeComponent()
     End Sub

@@ -314,6 +314,7 @@ Partial Public Class myWin_Cooperation_File_CSV_ReadCSVFile
         MyWindow.DocumentList.Reload()
         MyWindow.ProcessesHistory.Reload()
         Me.Cursor = Cursors.Arrow
+        If My.Application.FormAutoClose Then Me.Close()
     End Sub
 #End Region
 #Region "CB_Delimiter Selection Changed"

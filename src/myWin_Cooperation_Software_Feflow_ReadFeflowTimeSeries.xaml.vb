@@ -28,7 +28,7 @@ Public Class myWin_Cooperation_Software_Feflow_ReadFeflowTimeSeries
         FileDialog.CheckPathExists = True
         FileDialog.Multiselect = False
         Dim FileDialogResult As Boolean
-        FileDialogResult = CBool(FileDialog.ShowDialog)
+        FileDialogResult = FileDialog.ShowDialog = Forms.DialogResult.OK
         If FileDialogResult = True And Not IsNothing((FileDialog.FileName)) Then
             File = FileDialog.FileName
             If File = "" Then

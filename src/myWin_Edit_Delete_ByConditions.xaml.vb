@@ -58,9 +58,9 @@ Public Class myWin_Edit_Delete_ByConditions
                     Try
                         Dim cmd As String = txt_Command.Text
 
-                        ' From here dt is the document's own table, so the rows removed below
-                        ' leave that document too, and the new document gets this same table.
-                        dt = document.Document
+                        ' From here dt is a copy of the document's table, so the rows removed
+                        ' below leave only the new document.
+                        dt = document.Document.Copy()
 
                         Dim rows As DataRow() = document.Document.Select(cmd)
 

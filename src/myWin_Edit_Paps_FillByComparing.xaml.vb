@@ -210,6 +210,11 @@ Public Class myWin_Edit_Paps_FillByComparing
 							End While
 						End If
 					Next
+					'The last row, which the paired loop above does not add
+					Dim posledniRadaRow As DataRow = ComputedDT.NewRow
+					posledniRadaRow(0) = DocForFilling.Document.Rows(DocForFilling.Document.Rows.Count - 1)(0)
+					posledniRadaRow(1) = DocForFilling.Document.Rows(DocForFilling.Document.Rows.Count - 1)(1)
+					ComputedDT.Rows.Add(posledniRadaRow)
 				Else
 					MessageBox.Show("(Edit.Gaps.FillByComparing) Selected document (" & DocForFilling.DocumentName & ") is not time series.", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
 					mainWin.Log_Reload("Error", "(Edit.Gaps.FillByComparing) Selected document (" & DocForFilling.DocumentName & ") is not time series.")

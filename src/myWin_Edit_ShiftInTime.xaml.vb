@@ -218,7 +218,7 @@ Public Class myWin_Edit_ShiftInTime
                 Table = New DataTable("Series")
 
                 Dim col As DataColumn
-                col = New DataColumn("DateSpan")
+                col = New DataColumn("Date")
                 col.DataType = Type.GetType("System.DateTime")
                 Table.Columns.Add(col)
 

@@ -1,5 +1,4 @@
 Imports System.Data
-Imports System.Windows
 Imports System.Windows.Controls
 Public Partial Class myWin_Edit_Transform_Hourly_ToDaily
     Private Sub Button2_Click(sender As System.Object, e As System.Windows.RoutedEventArgs) Handles Button2.Click

@@ -108,7 +108,7 @@ Public Class myWin_Edit_Transform_UserDefined
     End Sub
 
     Private Sub txt_Span_S_PreviewKeyUp(sender As Object, e As Input.KeyEventArgs) Handles txt_Span_S.PreviewKeyUp
-        If Char.IsDigit(ChrW(e.Key)) Or Char.IsNumber(ChrW(e.Key)) Then
+        If (e.Key >= Input.Key.D0 And e.Key <= Input.Key.D9) Or (e.Key >= Input.Key.NumPad0 And e.Key <= Input.Key.NumPad9) Then
             RecalculateSpan()
         Else
             txt_Span_S.Undo()

@@ -164,7 +164,7 @@ Public Class myWin_Functions_UniteSeries
                     mainWin.Log_Reload("OK", "Functions.UniteSeries")
 
                     'VYTVORENIE NOVÉHO TABU
-                    Dim newContent As UserControls.WindowContent = New UserControls.WindowContent
+                    Dim newContent As WindowContent = New WindowContent
                     ' The tab and its content both carry the document ID.
                     newContent.Tag = myDocument.DocumentID
                     Dim newTab As Avalondock.DocumentContent = New Avalondock.DocumentContent

@@ -34,7 +34,7 @@ Class myWin_Visualization_SpecializedCharts_Predefined_SumCharts
         ' unchanged here.
         Select Case DisplayType
             Case "StackedArea"
-                Title = Title.ToString + ".StactedArea"
+                Title = Title.ToString + ".StackedArea"
             Case "StackedArea100"
                 Title = Title.ToString + ".StackedArea100"
             Case "StackedColumn"

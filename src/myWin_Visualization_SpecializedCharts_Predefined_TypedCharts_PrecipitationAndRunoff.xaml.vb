@@ -181,7 +181,7 @@ Public Class myWin_Visualization_SpecializedCharts_Predefined_TypedCharts_Precip
             AddHandler myNewDocument.IsActiveDocumentChanged, AddressOf my_MainWindow.RibbonCommand_Window_CloseContextual
             AddHandler myNewDocument.Initialized, AddressOf my_MainWindow.RibbonCommand_Window_CloseContextual
 
-            my_MainWindow.Log_Reload("OK", "Visualization.SpecializedCharts.Predefined.TypedCharts.Precipitation")
+            my_MainWindow.Log_Reload("OK", "Visualization.SpecializedCharts.Predefined.TypedCharts.PrecipitationAndRunoff")
         End If
         Me.Cursor = Cursors.Arrow
         ' Without FormAutoClose the dialog stays open so another chart can be made from it.

@@ -2,7 +2,12 @@ Imports System.Windows.Forms
 
 Module run
     Public isRegistered As Boolean = False
-    Private ServerURL As String = "http://licensing.example/"
+    ' The licence server's address: My.Settings.LicenseServerURL, by default http://licensing.example/
+    Private ReadOnly Property ServerURL As String
+        Get
+            Return My.Settings.LicenseServerURL
+        End Get
+    End Property
     Public Tool As String = "TS Editor"
     Public Version As String = "3.0"
     Private ComputerName As String = ""

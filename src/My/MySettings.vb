@@ -10,5 +10,14 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+
+        ' Address of the licence server that run.vb asks (App/Online.aspx, App/Instal.aspx, App/Deactivate.aspx)
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("http://licensing.example/")>
+        Public ReadOnly Property LicenseServerURL() As String
+            Get
+                Return CType(Me("LicenseServerURL"), String)
+            End Get
+        End Property
     End Class
 End Namespace
