@@ -70,7 +70,7 @@ Namespace Global.Microsoft.Windows.Controls
         Inherits TextBox
 
         Public Shared ReadOnly ValueProperty As DependencyProperty = DependencyProperty.Register("Value", GetType(Nullable(Of Integer)), GetType(IntegerUpDown),
-            New FrameworkPropertyMetadata(Nothing, FrameworkPropertyMetadataOptions.BindsTwoWayByDefault, AddressOf OnValueChanged, AddressOf CoerceValue))
+            New FrameworkPropertyMetadata(Nothing, FrameworkPropertyMetadataOptions.BindsTwoWayByDefault, AddressOf OnValueChanged, AddressOf CoerceToRange))
         Public Shared ReadOnly ValueChangedEvent As RoutedEvent = EventManager.RegisterRoutedEvent("ValueChanged", RoutingStrategy.Bubble, GetType(RoutedPropertyChangedEventHandler(Of Object)), GetType(IntegerUpDown))
 
         Public Property Minimum As Integer = Integer.MinValue
@@ -97,7 +97,7 @@ Namespace Global.Microsoft.Windows.Controls
             End RaiseEvent
         End Event
 
-        Private Shared Function CoerceValue(d As DependencyObject, value As Object) As Object
+        Private Shared Function CoerceToRange(d As DependencyObject, value As Object) As Object
             Dim box As IntegerUpDown = CType(d, IntegerUpDown)
             If value Is Nothing Then Return Nothing
             Return Math.Max(box.Minimum, Math.Min(box.Maximum, CInt(value)))
