@@ -53,7 +53,9 @@ Partial Module Basic
                 Area.AxisY.ScaleView.Zoomable = True
             End If
 
-            Dim mySeries As Series = myChart.Series.Add(Doc.DocumentName)
+            ' Two documents may bear the same name: the series is named by its DocumentID too
+            Dim mySeries As Series = myChart.Series.Add(Doc.DocumentName & " (" & Doc.DocumentID & ")")
+            mySeries.LegendText = Doc.DocumentName
             mySeries.ChartType = ChartType
             mySeries.ToolTip = "Series:     #SERIESNAME\nX:            #VALX\nY:            #VAL"
             mySeries.Legend = "Main Legend"

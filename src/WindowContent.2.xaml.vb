@@ -27,7 +27,10 @@ Partial Public Class WindowContent
                 ' Monthly reports: Year, Jan..Dec, Annual; year rows, then Min, Avg and Max rows
                 If My.Application.MyDocuments(i).FromFunction Like "Statistic.Specialized.Reports.Monthly.*" Then
                     DrawMonthlyReport(i)
-                ElseIf My.Application.MyDocuments(i).IsSeries Then
+                ElseIf My.Application.MyDocuments(i).FromFunction = "Visualization.StandardCharts.XY" Then
+                    ' Columns Date, X, Y1..Yn: each Y against X, as points
+                    DrawMultipleLinearChart(i, 1, DataVisualization.Charting.SeriesChartType.Point)
+                ElseIf My.Application.MyDocuments(i).IsSeries And My.Application.MyDocuments(i).Document.Columns.Contains("Value") Then
                     DrawSimpleLinearChart(i)
                 Else
                     DrawMultipleLinearChart(i)
@@ -71,7 +74,7 @@ Partial Public Class WindowContent
 
     End Sub
     'Vykreslenie viacerych spojitych grafov
-    Public Sub DrawMultipleLinearChart(ByVal VybranyDokument As Integer)
+    Public Sub DrawMultipleLinearChart(ByVal VybranyDokument As Integer, Optional ByVal XColumn As Integer = 0, Optional ByVal ChartType As DataVisualization.Charting.SeriesChartType = DataVisualization.Charting.SeriesChartType.FastLine)
 
         Try
             'Nastavenie Kurzora
@@ -84,16 +87,16 @@ Partial Public Class WindowContent
             'Nastavenie Scrollbar
             WF_Graph.ChartAreas(0).AxisX.ScrollBar.ButtonColor = Color.Lavender
 
-            ' Column 0 is the shared X value for every row, and each further column k becomes
-            ' series k-1. This again assumes the chart had no earlier series.
-            For k = 1 To (My.Application.MyDocuments(VybranyDokument).Document.Columns.Count - 1)
+            ' Column XColumn is the shared X value for every row, and each further column k becomes
+            ' series k-XColumn-1. This again assumes the chart had no earlier series.
+            For k = XColumn + 1 To (My.Application.MyDocuments(VybranyDokument).Document.Columns.Count - 1)
                 WF_Graph.Series.Add(My.Application.MyDocuments(VybranyDokument).Document.Columns(k).ColumnName)
-                WF_Graph.Series(k - 1).ChartType = DataVisualization.Charting.SeriesChartType.FastLine
-                WF_Graph.Series(k - 1).ToolTip = "Series:     #SERIESNAME\nX:            #VALX\nY:            #VAL"
-                WF_Graph.Series(k - 1).Legend = "Main Legend"
+                WF_Graph.Series(k - XColumn - 1).ChartType = ChartType
+                WF_Graph.Series(k - XColumn - 1).ToolTip = "Series:     #SERIESNAME\nX:            #VALX\nY:            #VAL"
+                WF_Graph.Series(k - XColumn - 1).Legend = "Main Legend"
 
                 For i = 0 To (My.Application.MyDocuments(VybranyDokument).Document.Rows.Count - 1)
-                    WF_Graph.Series(k - 1).Points.AddXY(My.Application.MyDocuments(VybranyDokument).Document.Rows(i).Item(0), My.Application.MyDocuments(VybranyDokument).Document.Rows(i).Item(k))
+                    WF_Graph.Series(k - XColumn - 1).Points.AddXY(My.Application.MyDocuments(VybranyDokument).Document.Rows(i).Item(XColumn), My.Application.MyDocuments(VybranyDokument).Document.Rows(i).Item(k))
                 Next
 
             Next

@@ -58,11 +58,12 @@ Public Class myWin_Edit_Delete_ByConditions
                     Try
                         Dim cmd As String = txt_Command.Text
 
+                        ' A malformed condition throws here, before dt is filled, so nothing is saved.
+                        Dim rows As DataRow() = document.Document.Select(cmd)
+
                         ' From here dt is a copy of the document's table, so the rows removed
                         ' below leave only the new document.
                         dt = document.Document.Copy()
-
-                        Dim rows As DataRow() = document.Document.Select(cmd)
 
                         ' Select returns an array, so removing its rows from dt does not disturb
                         ' this loop.

@@ -112,9 +112,15 @@ Namespace Global.AvalonDock
             Me.IsSelected = True
         End Sub
 
-        ''' <summary>Hides the tab when shown, shows it when hidden.</summary>
+        ''' <summary>Hides the tab when shown, and shows a visible sibling in its place; shows it when hidden.</summary>
         Public Sub ToggleAutoHide()
-            If Me.Visibility = Visibility.Visible Then Me.Visibility = Visibility.Collapsed Else Show()
+            If Me.Visibility <> Visibility.Visible Then Show() : Return
+            Me.Visibility = Visibility.Collapsed
+            Dim pane As ItemsControl = ItemsControl.ItemsControlFromItemContainer(Me)
+            If pane Is Nothing OrElse Not IsSelected Then Return
+            For Each sibling As TabItem In pane.Items.OfType(Of TabItem)()
+                If sibling.Visibility = Visibility.Visible Then sibling.IsSelected = True : Return
+            Next
         End Sub
 
         Protected Overrides Sub OnSelected(e As RoutedEventArgs)

@@ -29,24 +29,33 @@ Namespace Global.System.Windows.Controls
             Return found
         End Function
 
+        ' Set while Up or Down puts the highlighted suggestion into Text: the list stays as it is
+        Private m_Browsing As Boolean
+
+        ''' <summary>The suggestions open only while the user types in the box, not when code sets Text.</summary>
         Protected Overrides Sub OnTextChanged(e As TextChangedEventArgs)
             MyBase.OnTextChanged(e)
+            If m_Browsing Then Return
             Dim found As List(Of String) = Suggestions()
             m_List.ItemsSource = found
             m_Popup.MinWidth = ActualWidth
-            m_Popup.IsOpen = found.Count > 0 AndAlso Not (found.Count = 1 AndAlso found(0) = Text)
+            m_Popup.IsOpen = IsKeyboardFocused AndAlso found.Count > 0 AndAlso Not (found.Count = 1 AndAlso found(0) = Text)
         End Sub
 
         Protected Overrides Sub OnPreviewKeyDown(e As KeyEventArgs)
-            If m_Popup.IsOpen AndAlso e.Key = Key.Down Then
-                m_List.SelectedIndex = Math.Min(m_List.SelectedIndex + 1, m_List.Items.Count - 1)
-                e.Handled = True
-            ElseIf m_Popup.IsOpen AndAlso e.Key = Key.Up Then
-                m_List.SelectedIndex = Math.Max(m_List.SelectedIndex - 1, 0)
+            If m_Popup.IsOpen AndAlso (e.Key = Key.Down Or e.Key = Key.Up) Then
+                m_List.SelectedIndex = If(e.Key = Key.Down, Math.Min(m_List.SelectedIndex + 1, m_List.Items.Count - 1), Math.Max(m_List.SelectedIndex - 1, 0))
+                m_Browsing = True
+                Text = m_List.SelectedItem.ToString
+                CaretIndex = Text.Length
+                m_Browsing = False
                 e.Handled = True
             ElseIf m_Popup.IsOpen AndAlso e.Key = Key.Tab AndAlso m_List.SelectedItem IsNot Nothing Then
                 PickSelected()
                 e.Handled = True
+            ElseIf e.Key = Key.Enter Or e.Key = Key.F5 Then
+                ' The window runs the text: the suggestions close, so they take no later click
+                m_Popup.IsOpen = False
             End If
             MyBase.OnPreviewKeyDown(e)
         End Sub

@@ -22,22 +22,35 @@ Namespace Global.Microsoft.Windows.Controls
             End Set
         End Property
 
+        ' Set while Text and Value are brought into line, so that neither rewrites the other
+        Private m_Syncing As Boolean
+
         Private Shared Sub OnValueChanged(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
             Dim picker As DateTimePicker = CType(d, DateTimePicker)
             Dim value As Nullable(Of DateTime) = CType(e.NewValue, Nullable(Of DateTime))
+            If picker.m_Syncing Then Return
+            picker.m_Syncing = True
             picker.Text = If(value.HasValue, value.Value.ToString("G", CultureInfo.CurrentCulture), "")
+            picker.m_Syncing = False
         End Sub
 
-        Protected Overrides Sub OnLostFocus(e As RoutedEventArgs)
-            MyBase.OnLostFocus(e)
+        ''' <summary>Value follows the text as it changes; a text that is no date leaves Value as it was.</summary>
+        Protected Overrides Sub OnTextChanged(e As TextChangedEventArgs)
+            MyBase.OnTextChanged(e)
             Dim parsed As DateTime
+            If m_Syncing Then Return
+            m_Syncing = True
             If Text.Trim = "" Then
                 Value = Nothing
             ElseIf DateTime.TryParse(Text, CultureInfo.CurrentCulture, DateTimeStyles.None, parsed) Then
                 Value = parsed
-            Else
-                OnValueChanged(Me, New DependencyPropertyChangedEventArgs(ValueProperty, Value, Value))
             End If
+            m_Syncing = False
+        End Sub
+
+        Protected Overrides Sub OnLostFocus(e As RoutedEventArgs)
+            MyBase.OnLostFocus(e)
+            OnValueChanged(Me, New DependencyPropertyChangedEventArgs(ValueProperty, Value, Value))
         End Sub
     End Class
 
@@ -45,8 +58,19 @@ Namespace Global.Microsoft.Windows.Controls
     Public Class CheckListBox
         Inherits ListBox
 
+        Public Shared ReadOnly CheckBoxStyleProperty As DependencyProperty = DependencyProperty.Register("CheckBoxStyle", GetType(Style), GetType(CheckListBox))
+
         Public Property CheckForInvertedSelection As Boolean
+
+        ''' <summary>The style of the items' check boxes (the windows' XAML sets it by resource).</summary>
         Public Property CheckBoxStyle As Style
+            Get
+                Return CType(GetValue(CheckBoxStyleProperty), Style)
+            End Get
+            Set(value As Style)
+                SetValue(CheckBoxStyleProperty, value)
+            End Set
+        End Property
 
         Public Sub New()
             SelectionMode = Global.System.Windows.Controls.SelectionMode.Multiple
@@ -55,6 +79,8 @@ Namespace Global.Microsoft.Windows.Controls
                 .RelativeSource = New Global.System.Windows.Data.RelativeSource(Global.System.Windows.Data.RelativeSourceMode.FindAncestor, GetType(ListBoxItem), 1),
                 .Mode = Global.System.Windows.Data.BindingMode.TwoWay})
             check.SetBinding(CheckBox.ContentProperty, New Global.System.Windows.Data.Binding())
+            check.SetBinding(CheckBox.StyleProperty, New Global.System.Windows.Data.Binding("CheckBoxStyle") With {
+                .RelativeSource = New Global.System.Windows.Data.RelativeSource(Global.System.Windows.Data.RelativeSourceMode.FindAncestor, GetType(CheckListBox), 1)})
             ItemTemplate = New DataTemplate With {.VisualTree = check}
         End Sub
 
@@ -103,9 +129,12 @@ Namespace Global.Microsoft.Windows.Controls
             Return Math.Max(box.Minimum, Math.Min(box.Maximum, CInt(value)))
         End Function
 
+        ' Set while the text is read into Value, so that Value does not rewrite the text being typed
+        Private m_Typing As Boolean
+
         Private Shared Sub OnValueChanged(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
             Dim box As IntegerUpDown = CType(d, IntegerUpDown)
-            box.Text = If(e.NewValue Is Nothing, "", e.NewValue.ToString)
+            If Not box.m_Typing Then box.Text = If(e.NewValue Is Nothing, "", e.NewValue.ToString)
             box.RaiseEvent(New RoutedPropertyChangedEventArgs(Of Object)(e.OldValue, e.NewValue, ValueChangedEvent))
         End Sub
 
@@ -115,10 +144,18 @@ Namespace Global.Microsoft.Windows.Controls
             If e.Key = Key.Down Then Value = If(Value, 0) - 1 : e.Handled = True
         End Sub
 
+        ''' <summary>Value follows the text as it changes; a text that is no whole number leaves Value as it was.</summary>
+        Protected Overrides Sub OnTextChanged(e As TextChangedEventArgs)
+            MyBase.OnTextChanged(e)
+            Dim parsed As Integer
+            m_Typing = True
+            If Integer.TryParse(Text, parsed) Then Value = parsed
+            m_Typing = False
+        End Sub
+
         Protected Overrides Sub OnLostFocus(e As RoutedEventArgs)
             MyBase.OnLostFocus(e)
-            Dim parsed As Integer
-            If Integer.TryParse(Text, parsed) Then Value = parsed Else Text = If(Value.HasValue, Value.ToString, "")
+            Text = If(Value.HasValue, Value.ToString, "")
         End Sub
     End Class
 
