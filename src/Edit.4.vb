@@ -429,10 +429,10 @@ Partial Module Edit
                 Dim ar() As String
                 ar = mainDocName.Split(".")
                 newDocName = ar(0) & "." & newID
-                Dim Document As New MyDataClass.MyDocumentClass(newID, False, "Created", True, Nothing, newDocName, mainDocSource, "Edit.Update./", "", Date.Now, "", mainDocName, output)
+                Dim Document As New MyDataClass.MyDocumentClass(newID, False, "Created", True, Nothing, newDocName, mainDocSource, "Edit.Update.Math.Log(x)", "", Date.Now, "", mainDocName, output)
                 My.Application.MyDocuments.Add(Document)
 
-                Dim processing1 As New MyDataClass.MyProcessingClass(newID, mainDocName, "Edit.Update./", Document.DocumentName)
+                Dim processing1 As New MyDataClass.MyProcessingClass(newID, mainDocName, "Edit.Update.Math.Log(x)", Document.DocumentName)
                 My.Application.ProcessingHistory.Add(processing1)
                 imw.Log_Reload("OK", "Edit.Update.Math.Log(x)")
                 major_cislo.Add(newID)

@@ -581,7 +581,7 @@ Partial Module Edit
     End Function
 
     ''' <summary>
-    ''' Builds, for each selected series, a new series from runs of equal consecutive values. The
+    ''' Builds, for each selected series, a new series without its runs of equal consecutive values. The
     ''' outer loop variable is moved forward inside the body to skip each run once it has been
     ''' counted.
     ''' </summary>
@@ -635,27 +635,21 @@ Partial Module Edit
                         If CurrentValue = NextValue Then
                             Dim AllDeleted As Integer = 0
                             ' Counts the run of points equal to CurrentValue, starting at i
-                            ' itself. The first point that differs is copied to the output and
-                            ' ends the run. Points inside the run are never copied.
+                            ' itself. The first point that differs ends the run. Points inside
+                            ' the run are never copied.
                             For j As Integer = i To ObserverDocument.Document.Rows.Count - 1
                                 If ObserverDocument.Document.Rows(j)(1) = CurrentValue Then
                                     AllDeleted = AllDeleted + 1
                                 Else
-                                    'Create row
-                                    NewRow = MyNewDocument.NewRow()
-                                    NewRow(0) = ObserverDocument.Document.Rows(j)(0)
-                                    NewRow(1) = ObserverDocument.Document.Rows(j)(1)
-                                    MyNewDocument.Rows.Add(NewRow)
-
                                     'Set new i
                                     i = j - 1
                                     AllDeleted = 0
 
                                     ' Exit For ends the run loop. Because i was just set to j - 1,
                                     ' the outer Next moves i to j, so the scan resumes at the
-                                    ' point that ended the run. That point is already in the
-                                    ' output and is compared again with its successor, since it
-                                    ' may start the next run.
+                                    ' point that ended the run. That point is compared with its
+                                    ' successor, since it may start the next run, and is copied
+                                    ' below only when it does not.
                                     Exit For
                                 End If
 
@@ -683,9 +677,24 @@ Partial Module Edit
                                     End If
                                 End If
                             Next
+                        Else
+                            'Create row
+                            NewRow = MyNewDocument.NewRow()
+                            NewRow(0) = ObserverDocument.Document.Rows(i)(0)
+                            NewRow(1) = ObserverDocument.Document.Rows(i)(1)
+                            MyNewDocument.Rows.Add(NewRow)
                         End If
 
                     Next
+                    ' The last point is never i above; it is kept when it differs from the point
+                    ' before it, so it belongs to no run.
+                    Dim LastIndex As Integer = ObserverDocument.Document.Rows.Count - 1
+                    If LastIndex > 0 AndAlso ObserverDocument.Document.Rows(LastIndex)(1) <> ObserverDocument.Document.Rows(LastIndex - 1)(1) Then
+                        NewRow = MyNewDocument.NewRow()
+                        NewRow(0) = ObserverDocument.Document.Rows(LastIndex)(0)
+                        NewRow(1) = ObserverDocument.Document.Rows(LastIndex)(1)
+                        MyNewDocument.Rows.Add(NewRow)
+                    End If
                 Else
                     MessageBox.Show("(Edit.Delete.ByCourse.Constant) Selected document is not time series.", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
                     myWin.Log_Reload("Error", "(Edit.Delete.ByCourse.Constant) Selected document is not time series.")

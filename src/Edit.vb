@@ -114,7 +114,7 @@ Partial Module Edit
                     SelectDocumentName = SourceDocument.DocumentName
                     SelectDocumentSource = SourceDocument.DocumentSource
 
-                    For m As Integer = 0 To SourceDocument.Document.Rows.Count - 2
+                    For m As Integer = 0 To SourceDocument.Document.Rows.Count - 1
                         ' Only the date is copied. The Value column of the new row stays empty,
                         ' like the source value.
                         If IsDBNull(SourceDocument.Document.Rows(m)(1)) Then
@@ -211,7 +211,7 @@ Partial Module Edit
                     SelectDocumentName = SourceDocument.DocumentName
                     SelectDocumentSource = SourceDocument.DocumentSource
 
-                    For m As Integer = 0 To SourceDocument.Document.Rows.Count - 2
+                    For m As Integer = 0 To SourceDocument.Document.Rows.Count - 1
                         ' Empty values are excluded before the comparison with zero.
                         If Not IsDBNull(SourceDocument.Document.Rows(m)(1)) Then
                             If SourceDocument.Document.Rows(m)(1) = 0 Then
@@ -428,10 +428,6 @@ Partial Module Edit
                                 End If
 
                                 If n = SourceDocument.Document.Rows.Count - 1 AndAlso Counter > 0 Then
-                                    Dim NewRow As DataRow = SelectDocument.NewRow
-                                    NewRow.Item(0) = SourceDocument.Document.Rows(n)(0)
-                                    NewRow.Item(1) = SourceDocument.Document.Rows(n)(1)
-                                    SelectDocument.Rows.Add(NewRow)
                                     m = n - 1
                                     Counter = 0
                                 End If

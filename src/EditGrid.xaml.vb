@@ -104,9 +104,7 @@ Public Class EditGrid
                             Decimal.TryParse(NovaZostava(1).TrimStart, _hod)
 
                             If Not IsNothing(_cas) Then
-                                ' Only the calendar date survives the long date string, so pasted
-                                ' times of day become midnight.
-                                row(0) = _cas.ToLongDateString
+                                row(0) = _cas
                                 If Not IsNothing(_hod) Then
                                     row(1) = _hod
                                 Else

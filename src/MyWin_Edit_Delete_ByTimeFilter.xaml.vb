@@ -409,7 +409,7 @@ Public Class myWin_Edit_Delete_ByTimeFilter
                     End If
                     '------------- DAY OF WEEK (select day of week filter) -------------------- 
                     If (DateBreaked = True) And (chk_DayOfWeek.IsChecked = True) Then
-                        If DateOriginal.DayOfWeek >= stk_DayOfWeekStart.SelectedItem And DateOriginal.DayOfWeek <= stk_DayOfWeekEnd.SelectedItem Then
+                        If Weekday(DateOriginal, FirstDayOfWeek.Monday) >= stk_DayOfWeekStart.SelectedItem And Weekday(DateOriginal, FirstDayOfWeek.Monday) <= stk_DayOfWeekEnd.SelectedItem Then
                             '------ Is date in range of day of week ------------
                             DateBreaked = True
                         Else

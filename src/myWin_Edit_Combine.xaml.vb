@@ -196,6 +196,8 @@ Public Class myWin_Edit_Combine
                                 type = "Po"
                             End If
                         End If
+                        ' A shared date is written at its first row ("Po"), so its second row is skipped.
+                        If type = "Pred" Then Continue For
                         If type = Nothing Then
                         ElseIf type = "Pred" Then
                             If sortData.Rows(i2)(1) = "A" Then
@@ -356,7 +358,9 @@ Public Class myWin_Edit_Combine
                             End If
                         End If
                         ' For an unpaired row, Adata holds the value from whichever series the row
-                        ' came from.
+                        ' came from. A shared date is written at its first row ("Po"), so its
+                        ' second row is skipped.
+                        If type = "Pred" Then Continue For
                         If type = Nothing Then
                             Adata = sortData.Rows(i2)(2)
                         ElseIf type = "Pred" Then

@@ -93,7 +93,7 @@ Public Class myWin_Edit_Delete_ByConditions
                 ' "Sales.7".
                 docName2 = DocName_Array(0) & "." & IDnumber
 
-                Dim doc As New MyDataClass.MyDocumentClass(IDnumber, False, "Created", False, Nothing, docName2, docSource, "Edit.Delete.ByConditions", "", DateTime.Now, "", docName, dt)
+                Dim doc As New MyDataClass.MyDocumentClass(IDnumber, False, "Created", True, Nothing, docName2, docSource, "Edit.Delete.ByConditions", "", DateTime.Now, "", docName, dt)
 
                 My.Application.MyDocuments.Add(doc)
 

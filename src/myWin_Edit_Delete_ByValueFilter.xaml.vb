@@ -149,7 +149,7 @@ Partial Public Class myWin_Edit_Delete_ByValueFilter
                 ' Only the text before the first dot is kept. With "Flow.raw.csv" and counter
                 ' 7, the name becomes "Flow.8".
                 myDocumentName = myNazov.Split(".")(0) & "." & CType(myPocitNovychDokumentov, String)
-                Dim OutputDocument As MyDataClass.MyDocumentClass = New MyDataClass.MyDocumentClass(myPocitNovychDokumentov, False, "Created", False, Nothing, myDocumentName, myZdroj, "Edit.Delete.ByValueRange", "", Date.Now, "", myNazov, InvestigatedDocument)
+                Dim OutputDocument As MyDataClass.MyDocumentClass = New MyDataClass.MyDocumentClass(myPocitNovychDokumentov, False, "Created", True, Nothing, myDocumentName, myZdroj, "Edit.Delete.ByValueRange", "", Date.Now, "", myNazov, InvestigatedDocument)
                 My.Application.MyDocuments.Add(OutputDocument) 'Dokument zapisem do Mydocuments
                 Dim FilterProcess As MyDataClass.MyProcessingClass = New MyDataClass.MyProcessingClass(myPocitNovychDokumentov, myNazov, "Edit.Delete.ByValueRange", OutputDocument.DocumentName) 'Proces zapisem do myProcessingu
                 My.Application.ProcessingHistory.Add(FilterProcess)

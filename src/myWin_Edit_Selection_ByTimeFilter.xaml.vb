@@ -378,7 +378,7 @@ Public Class myWin_Edit_Selection_ByTimeFilter
                         End If
 
                         If AddRow And chk_DayOfWeek.IsChecked Then
-                            If tmpDateTime.DayOfWeek >= stk_DayOfWeekStart.SelectedItem And tmpDateTime.DayOfWeek <= stk_DayOfWeekEnd.SelectedItem Then
+                            If Weekday(tmpDateTime, FirstDayOfWeek.Monday) >= stk_DayOfWeekStart.SelectedItem And Weekday(tmpDateTime, FirstDayOfWeek.Monday) <= stk_DayOfWeekEnd.SelectedItem Then
                                 AddRow = True
                             Else
                                 AddRow = False

@@ -338,7 +338,7 @@ Public Class myWin_Edit_Transform_UserDefined
                             End If
                         Case 1 'min
                             Dim pomCD1 As Integer = 0
-                            Dim pomCD2 As Integer = 0
+                            Dim pomCD2 As Integer = pomDoc.Document.Rows.Count - 1
                             Dim pomD1 As Date
                             Dim pomD2 As Date
                             ' The aggregation window is centred on the new date and reaches half a
@@ -353,7 +353,7 @@ Public Class myWin_Edit_Transform_UserDefined
                                 End If
                             Next
                             ' The window ends on the row just before the first date at or past the
-                            ' upper bound.
+                            ' upper bound, or on the last source row when no date reaches it.
                             For pomRowD2 = pomRowD1 To pomDoc.Document.Rows.Count - 1
                                 pomD2 = pomDoc.Document.Rows(pomRowD2).Item(0)
                                 If pomD2 >= pomNextDate.AddDays(pomNewTimeStep.TotalDays / 2) Then
@@ -373,7 +373,7 @@ Public Class myWin_Edit_Transform_UserDefined
                             End If
                         Case 2 'max
                             Dim pomCD1 As Integer = 0
-                            Dim pomCD2 As Integer = 0
+                            Dim pomCD2 As Integer = pomDoc.Document.Rows.Count - 1
                             Dim pomD1 As Date
                             Dim pomD2 As Date
                             For pomRowD1 = pomRowD1 To pomDoc.Document.Rows.Count - 1
@@ -402,7 +402,7 @@ Public Class myWin_Edit_Transform_UserDefined
                             End If
                         Case 3 'sum
                             Dim pomCD1 As Integer = 0
-                            Dim pomCD2 As Integer = 0
+                            Dim pomCD2 As Integer = pomDoc.Document.Rows.Count - 1
                             Dim pomD1 As Date
                             Dim pomD2 As Date
                             For pomRowD1 = pomRowD1 To pomDoc.Document.Rows.Count - 1
@@ -429,7 +429,7 @@ Public Class myWin_Edit_Transform_UserDefined
                             End If
                         Case 4 'mean
                             Dim pomCD1 As Integer = 0
-                            Dim pomCD2 As Integer = 0
+                            Dim pomCD2 As Integer = pomDoc.Document.Rows.Count - 1
                             Dim pomD1 As Date
                             Dim pomD2 As Date
                             For pomRowD1 = pomRowD1 To pomDoc.Document.Rows.Count - 1
