@@ -88,7 +88,7 @@ Partial Module Basic
                     DataRow = DataTable.NewRow
                     DataRow.Item(0) = Document.DocumentName
                     ' "/" is floating division in Visual Basic, so 5 / 2 gives 2.5 rather than 2.
-                    DataRow.Item(1) = Constant_sum / Constant_count
+                    DataRow.Item(1) = If(Constant_count > 0, Constant_sum / Constant_count, 0)
                     DataTable.Rows.Add(DataRow)
                 Else
                     MessageBox.Show("(Properties.ConstantSegments.AverageLength) Selected document is not time series.", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -422,6 +422,7 @@ Partial Module Basic
                                     Exit For
                                 End If
                                 If w = Document.Document.Rows.Count - 1 Then
+                                    k = w - 1
                                 End If
                             Next
                         End If
@@ -532,9 +533,9 @@ Partial Module Basic
                                     Exit For
                                 End If
 
-                                If w = Document.Document.Rows.Count - 1 Then
+                                If w = Document.Document.Rows.Count - 2 Then
                                     If Segments_sum > 0 Then
-                                        k = w - 1
+                                        k = w
                                     End If
                                 End If
                             Next
@@ -546,7 +547,7 @@ Partial Module Basic
 
                     DataRow.Item(0) = Document.DocumentName
                     ' "/" is floating division, so the mean keeps its fraction.
-                    DataRow.Item(1) = Segments_sum / Segments_count
+                    DataRow.Item(1) = If(Segments_count > 0, Segments_sum / Segments_count, 0)
                     DataTable.Rows.Add(DataRow)
                 Else
                     MessageBox.Show("(Properties.IncreasingSegments.AverageLength) Selected document is not time series.", "Error", MessageBoxButton.OK, MessageBoxImage.Error)

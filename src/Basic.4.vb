@@ -61,9 +61,9 @@ Partial Module Basic
                                     m = k - 1
                                     Exit For
                                 End If
-                                If k = file_doc.Document.Rows.Count - 1 Then
+                                If k = file_doc.Document.Rows.Count - 2 Then
                                     If Count > 0 Then
-                                        m = k - 1
+                                        m = k
                                     End If
                                 End If
                             Next
@@ -171,13 +171,13 @@ Partial Module Basic
                                     Count = 0
                                     Exit For
                                 End If
-                                If k = file_doc.Document.Rows.Count - 1 Then
+                                If k = file_doc.Document.Rows.Count - 2 Then
                                     If Count > 0 Then
                                         Dim newRow As DataRow = table_result.NewRow()
                                         newRow(0) = file_doc.Document.Rows(m)(0)
                                         newRow(1) = Count
                                         table_result.Rows.Add(newRow)
-                                        m = k - 1
+                                        m = k
                                         Count = 0
                                     End If
                                 End If
@@ -258,7 +258,8 @@ Partial Module Basic
                                     m = k - 1
                                     Exit For
                                 End If
-                                If k = file_doc.Document.Rows.Count - 1 Then
+                                If k = file_doc.Document.Rows.Count - 2 Then
+                                    m = k
                                 End If
                             Next
                         End If
@@ -341,9 +342,9 @@ Partial Module Basic
                                     m = k - 1
                                     Exit For
                                 End If
-                                If k = file_doc.Document.Rows.Count - 1 Then
+                                If k = file_doc.Document.Rows.Count - 2 Then
                                     If count > 0 Then
-                                        m = k - 1
+                                        m = k
                                     End If
                                 End If
                             Next
@@ -437,9 +438,9 @@ Partial Module Basic
                                     m = k - 1
                                     Exit For
                                 End If
-                                If k = file_doc.Document.Rows.Count - 1 Then
+                                If k = file_doc.Document.Rows.Count - 2 Then
                                     If Count > 0 Then
-                                        m = k - 1
+                                        m = k
                                     End If
                                 End If
                             Next
@@ -530,13 +531,13 @@ Partial Module Basic
                                     Count = 0
                                     Exit For
                                 End If
-                                If k = file_doc.Document.Rows.Count - 1 Then
+                                If k = file_doc.Document.Rows.Count - 2 Then
                                     If Count > 0 Then
                                         Dim newRow As DataRow = table_result.NewRow()
                                         newRow(0) = file_doc.Document.Rows(m)(0)
                                         newRow(1) = Count
                                         table_result.Rows.Add(newRow)
-                                        m = k - 1
+                                        m = k
                                         Count = 0
                                     End If
                                 End If

@@ -2294,7 +2294,7 @@ Public Module Statistic
                             If rMIN = Nothing Then
                                 rMIN = CDec(Temp_DT.Rows(i)(m + 1))
                             Else
-                                If rMIN > Temp_DT.Rows(i)(m + 1) Then
+                                If rMIN < Temp_DT.Rows(i)(m + 1) Then
                                     rMIN = CDec(Temp_DT.Rows(i)(m + 1))
                                 End If
                             End If
@@ -2490,20 +2490,19 @@ Public Module Statistic
                 Next
 
                 Dim rMIN As Decimal = 0
+                Dim rPOC0 As Decimal = 0
                 For i = 0 To Temp_DT.Rows.Count - 4
                     For m = 0 To 11
                         If Not (IsDBNull(Temp_DT.Rows(i)(m + 1))) Then
-                            If rMIN = Nothing Then
-                                rMIN = CDec(Temp_DT.Rows(i)(m + 1))
-                            Else
-                                If rMIN > Temp_DT.Rows(i)(m + 1) Then
-                                    rMIN = CDec(Temp_DT.Rows(i)(m + 1))
-                                End If
-                            End If
+                            rMIN = rMIN + CDbl(cPomoc(i, m))
+                            rPOC0 = rPOC0 + CDbl(cPoc(i, m))
                         End If
                     Next
-                    Temp_DT.Rows(i)(13) = rMIN
+                    If Not (rPOC0 = 0) Then
+                        Temp_DT.Rows(i)(13) = rMIN / rPOC0
+                    End If
                     rMIN = Nothing
+                    rPOC0 = Nothing
                 Next
 
                 For m = 0 To 12
@@ -2691,13 +2690,7 @@ Public Module Statistic
                 For i = 0 To Temp_DT.Rows.Count - 4
                     For m = 0 To 11
                         If Not (IsDBNull(Temp_DT.Rows(i)(m + 1))) Then
-                            If rMIN = Nothing Then
-                                rMIN = CDec(Temp_DT.Rows(i)(m + 1))
-                            Else
-                                If rMIN > Temp_DT.Rows(i)(m + 1) Then
-                                    rMIN = CDec(Temp_DT.Rows(i)(m + 1))
-                                End If
-                            End If
+                            rMIN = rMIN + CDec(Temp_DT.Rows(i)(m + 1))
                         End If
                     Next
                     Temp_DT.Rows(i)(13) = rMIN
@@ -2888,13 +2881,7 @@ Public Module Statistic
                 For i = 0 To Temp_DT.Rows.Count - 4
                     For m = 0 To 11
                         If Not (IsDBNull(Temp_DT.Rows(i)(m + 1))) Then
-                            If rMIN = Nothing Then
-                                rMIN = CDec(Temp_DT.Rows(i)(m + 1))
-                            Else
-                                If rMIN > Temp_DT.Rows(i)(m + 1) Then
-                                    rMIN = CDec(Temp_DT.Rows(i)(m + 1))
-                                End If
-                            End If
+                            rMIN = rMIN + CDec(Temp_DT.Rows(i)(m + 1))
                         End If
                     Next
                     Temp_DT.Rows(i)(13) = rMIN

@@ -176,6 +176,7 @@ Public Class myWin_Statistic_Seasonal_Min
                                         dt_result.Rows(j).Item(i + 1) = min_value
                                     End If
                                     min_value = 0
+                                    value_is_count = False
                                     ' The closing row is kept rather than skipped, because it may
                                     ' already lie inside the next year's window.
                                     last_saved_row = k
@@ -211,6 +212,7 @@ Public Class myWin_Statistic_Seasonal_Min
                                         dt_result.Rows(j).Item(i + 1) = max_value
                                     End If
                                     max_value = 0
+                                    value_is_count = False
                                     last_saved_row = k
                                     Exit For
                                 End If
@@ -278,6 +280,7 @@ Public Class myWin_Statistic_Seasonal_Min
                                         dt_result.Rows(j).Item(i + 1) = sum_value
                                     End If
                                     sum_value = 0
+                                    value_is_count = False
                                     last_saved_row = k
                                     Exit For
 
@@ -311,6 +314,7 @@ Public Class myWin_Statistic_Seasonal_Min
                                         dt_result.Rows(j).Item(i + 1) = sum_value
                                     End If
                                     sum_value = 0
+                                    value_is_count = False
                                     last_saved_row = k
                                     Exit For
 

@@ -129,7 +129,7 @@ Class MyWin_Visualization_SpecializedCharts_Predefined_RangeCharts_FromMoreSerie
                                 ' A lower row is kept only when an upper value was set for its
                                 ' date. Dates present in just one document are dropped from the
                                 ' result.
-                                If Not Zaznam(2) = Nothing Then
+                                If Not IsDBNull(Zaznam(2)) Then
                                     ' Only a match moves the resume point. A lower date with no
                                     ' upper match leaves it alone, so later dates can still match.
                                     ' The matched row itself is where the next search starts, so

@@ -291,7 +291,7 @@ Partial Public Class myWin_Functions_ProfileInTime
                             End If
                         Next
                         For j = 0 To myArray.Length - 1
-                            myData.Rows(i).Item(2 + j) = myArray(j)
+                            If myArray(j) <> Nothing Then myData.Rows(i).Item(2 + j) = myArray(j)
                         Next
                     Next
 
@@ -387,7 +387,7 @@ Partial Public Class myWin_Functions_ProfileInTime
                             End If
                         Next
                         For j = 0 To myArray.Length - 1
-                            myData.Rows(i).Item(2 + j) = myArray(j)
+                            If myArray(j) <> Nothing Then myData.Rows(i).Item(2 + j) = myArray(j)
                         Next
                     Next
 
@@ -434,7 +434,7 @@ Partial Public Class myWin_Functions_ProfileInTime
                             End If
                         Next
                         For j = 0 To 11
-                            myData.Rows(i).Item(2 + j) = myArray(j)
+                            If myArray(j) <> Nothing Then myData.Rows(i).Item(2 + j) = myArray(j)
                         Next
                     Next
 
@@ -522,7 +522,7 @@ Partial Public Class myWin_Functions_ProfileInTime
                             End If
                         Next
                         For j = 0 To 11
-                            myData.Rows(i).Item(2 + j) = myArray(j)
+                            If myArray(j) <> Nothing Then myData.Rows(i).Item(2 + j) = myArray(j)
                         Next
                     Next
 

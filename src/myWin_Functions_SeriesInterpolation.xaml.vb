@@ -98,8 +98,8 @@ Public Class myWin_Functions_SeriesInterpolation
                     ValueA = DocumentA.Document.Rows(a)(1)
                     ValueB = DocumentB.Document.Rows(b)(1)
                     ' With Ba = 0 and Bb = 100 the divisor is always 100. Example: slider 50, A =
-                    ' 10, B = 20 gives 10 + ((40 * 20) - (50 * 10)) / 100 = 13.
-                    ValueAB = ValueA + (((Ab - ValueA) * ValueB - (Ab - Ba) * ValueA) / (Bb - Ba))
+                    ' 10, B = 20 gives 10 + (50 * 10) / 100 = 15. Slider 0 gives A, 100 gives B.
+                    ValueAB = ValueA + (Ab - Ba) * (ValueB - ValueA) / (Bb - Ba)
                     newrow = MyData.NewRow
                     newrow(0) = Ai
                     newrow(1) = ValueAB
