@@ -155,7 +155,7 @@ Public Class myWin_Statistic_Seasonal_Min
                     Select Case StatisticType
                         Case "Min"
                             Dim value_is_count As Boolean = False
-                            Dim min_value As Decimal
+                            Dim min_value As Decimal = 0
 
                             For k As Integer = last_saved_row To List_Of_Files(i).Document.Rows.Count - 1
                                 Dim dt As DateTime
@@ -184,14 +184,14 @@ Public Class myWin_Statistic_Seasonal_Min
                                 End If
                             Next
 
-                            'pokud hodnota existuje, pak je tu vložit do posledního řádku
+                            'pokud hodnota existuje, pak ji vložit do řádku počítaného roku j
                             If value_is_count = True Then
-                                dt_result.Rows(dt_result.Rows.Count - 1).Item(i + 1) = min_value
+                                dt_result.Rows(j).Item(i + 1) = min_value
                             End If
 
                         Case "Max"
                             Dim value_is_count As Boolean = False
-                            Dim max_value As Decimal
+                            Dim max_value As Decimal = 0
 
                             For k As Integer = last_saved_row To List_Of_Files(i).Document.Rows.Count - 1
                                 Dim dt As DateTime
@@ -218,15 +218,15 @@ Public Class myWin_Statistic_Seasonal_Min
                                 End If
                             Next
 
-                            'pokud hodnota existuje, pak je tu vložit do posledního řádku
+                            'pokud hodnota existuje, pak ji vložit do řádku počítaného roku j
                             If value_is_count = True Then
-                                dt_result.Rows(dt_result.Rows.Count - 1).Item(i + 1) = max_value
+                                dt_result.Rows(j).Item(i + 1) = max_value
                             End If
 
                         Case "Avg"
                             Dim value_is_count As Boolean = False
-                            Dim avg_value As Decimal
-                            Dim avg_value_count As Integer
+                            Dim avg_value As Decimal = 0
+                            Dim avg_value_count As Integer = 0
 
                             For k As Integer = last_saved_row To List_Of_Files(i).Document.Rows.Count - 1
 
@@ -253,16 +253,16 @@ Public Class myWin_Statistic_Seasonal_Min
 
                             Next
 
-                            'pokud hodnota existuje, pak je tu vložit do posledního řádku
+                            'pokud hodnota existuje, pak ji vložit do řádku počítaného roku j
                             If value_is_count = True Then
                                 If avg_value_count > 0 Then
-                                    dt_result.Rows(dt_result.Rows.Count - 1).Item(i + 1) = avg_value / avg_value_count
+                                    dt_result.Rows(j).Item(i + 1) = avg_value / avg_value_count
                                 End If
                             End If
 
                         Case "Sum"
                             Dim value_is_count As Boolean = False
-                            Dim sum_value As Decimal
+                            Dim sum_value As Decimal = 0
 
                             For k As Integer = last_saved_row To List_Of_Files(i).Document.Rows.Count - 1
 
@@ -288,15 +288,15 @@ Public Class myWin_Statistic_Seasonal_Min
 
                             Next
 
-                            'pokud hodnota existuje, pak je tu vložit do posledního řádku
+                            'pokud hodnota existuje, pak ji vložit do řádku počítaného roku j
                             If value_is_count = True Then
-                                dt_result.Rows(dt_result.Rows.Count - 1).Item(i + 1) = sum_value
+                                dt_result.Rows(j).Item(i + 1) = sum_value
                             End If
 
                         Case "Count"
                             Dim value_is_count As Boolean = False
                             ' The count is kept as an Integer and widened into the Decimal column.
-                            Dim sum_value As Integer
+                            Dim sum_value As Integer = 0
 
                             For k As Integer = last_saved_row To List_Of_Files(i).Document.Rows.Count - 1
 
@@ -322,9 +322,9 @@ Public Class myWin_Statistic_Seasonal_Min
 
                             Next
 
-                            'pokud hodnota existuje, pak je tu vložit do posledního řádku
+                            'pokud hodnota existuje, pak ji vložit do řádku počítaného roku j
                             If value_is_count = True Then
-                                dt_result.Rows(dt_result.Rows.Count - 1).Item(i + 1) = sum_value
+                                dt_result.Rows(j).Item(i + 1) = sum_value
                             End If
 
                     End Select
