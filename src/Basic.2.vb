@@ -46,7 +46,7 @@ Partial Module Basic
                     NewColumn.DataType = Type.GetType("System.Decimal")
                     tbl.Columns.Add(NewColumn)
 
-                    Dim reader As New StreamReader(fileName)
+                    Using reader As New StreamReader(fileName)
                     reader.Read()
                     ' The first line is the header and holds no data.
                     reader.ReadLine()    ' Read table header: Time series data  / separate with tab 
@@ -59,11 +59,11 @@ Partial Module Basic
 
                             'Vytvorim novy R
                             Dim date_temp As Date
-                            Date.TryParse(parts(0), date_temp)
+                            Dim date_ok As Boolean = Date.TryParse(parts(0), date_temp)
                             Dim value_temp As Decimal
-                            Decimal.TryParse(parts(1), value_temp)
+                            If parts.Length > 1 Then Decimal.TryParse(parts(1), value_temp)
 
-                            If Not IsNothing(date_temp) Then
+                            If date_ok Then
                                 Dim NewRow As DataRow = tbl.NewRow
                                 NewRow(0) = date_temp
                                 NewRow(1) = value_temp
@@ -73,6 +73,7 @@ Partial Module Basic
                     End While
                     reader.Dispose()
                     reader.Close()
+                    End Using
 
                     ' Step detection reads up to row 11, so at least 12 rows are needed. Files
                     ' with 15 rows or fewer are rejected with a message, and the loop goes on with
@@ -251,7 +252,7 @@ Partial Module Basic
         myMainWindow.Cursor = Cursors.Wait
 
         For i As Integer = 0 To DocList.Count - 1
-            Dim myDoc As MyDataClass.MyDocumentClass
+            Dim myDoc As MyDataClass.MyDocumentClass = Nothing
             For d As Integer = 0 To My.Application.MyDocuments.Count - 1
                 If DocList(i).ToString = My.Application.MyDocuments(d).DocumentID.ToString Then
                     myDoc = My.Application.MyDocuments(d)
@@ -448,6 +449,7 @@ Partial Module Basic
         Dim Index As Integer = -1
         Dim mydoc As MyDataClass.MyDocumentClass
         For i = 0 To SelectedDocuments.Count - 1
+            mydoc = Nothing
             For x = 0 To My.Application.MyDocuments.Count - 1
                 If My.Application.MyDocuments(x).DocumentID = SelectedDocuments(i) Then
                     mydoc = My.Application.MyDocuments(x)
@@ -541,6 +543,7 @@ Partial Module Basic
         Dim Index As Integer = -1
         Dim mydoc As MyDataClass.MyDocumentClass
         For i = 0 To SelectedDocuments.Count - 1
+            mydoc = Nothing
             For x = 0 To My.Application.MyDocuments.Count - 1
                 If My.Application.MyDocuments(x).DocumentID = SelectedDocuments(i) Then
                     mydoc = My.Application.MyDocuments(x)
@@ -556,10 +559,11 @@ Partial Module Basic
                     NewRow(0) = mydoc.DocumentName
                     ' Start and End come from the first and last stored rows, not from a min or
                     ' max search, so they give the true span only while the rows are in date
-                    ' order. An empty series has no row 0 to read, and this function has no Try
-                    ' around it.
-                    NewRow(1) = mydoc.Document.Rows(0)(0)
-                    NewRow(2) = mydoc.Document.Rows(mydoc.Document.Rows.Count - 1)(0)
+                    ' order. An empty series gets no Start and End.
+                    If mydoc.Document.Rows.Count > 0 Then
+                        NewRow(1) = mydoc.Document.Rows(0)(0)
+                        NewRow(2) = mydoc.Document.Rows(mydoc.Document.Rows.Count - 1)(0)
+                    End If
                     myNewTable.Rows.Add(NewRow)
                 Else
                     MessageBox.Show("(Properties.TimeRanges) Selected document is not time series.", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
