@@ -34,7 +34,7 @@ Partial Module Basic
         ' Unknown IDs are skipped silently. Documents that are not series are reported and
         ' skipped, and the remaining selections are still processed.
         For MyDocument As Integer = 0 To SelectedDocuments.Count - 1
-            Dim selectedDocument_ As MyDataClass.MyDocumentClass
+            Dim selectedDocument_ As MyDataClass.MyDocumentClass = Nothing
 
 
             For i As Integer = 0 To My.Application.MyDocuments.Count - 1
@@ -182,7 +182,7 @@ Partial Module Basic
             Dim MyDocumentName As String = ""
             Dim MyDocumentSource As String = ""
             Dim MyDocumentArrayIndex As Integer = -1
-            Dim selectedDocument_ As MyDataClass.MyDocumentClass
+            Dim selectedDocument_ As MyDataClass.MyDocumentClass = Nothing
 
 
             For i As Integer = 0 To My.Application.MyDocuments.Count - 1
@@ -309,7 +309,7 @@ Partial Module Basic
             Dim MyDocumentName As String = ""
             Dim MyDocumentSource As String = ""
             Dim MyDocumentArrayIndex As Integer = -1
-            Dim selectedDocument_ As MyDataClass.MyDocumentClass
+            Dim selectedDocument_ As MyDataClass.MyDocumentClass = Nothing
 
 
             For i As Integer = 0 To My.Application.MyDocuments.Count - 1
@@ -419,7 +419,7 @@ Partial Module Basic
             Dim MyDocumentName As String = ""
             Dim MyDocumentSource As String = ""
             Dim MyDocumentArrayIndex As Integer = -1
-            Dim selectedDocument_ As MyDataClass.MyDocumentClass
+            Dim selectedDocument_ As MyDataClass.MyDocumentClass = Nothing
 
 
             For i As Integer = 0 To My.Application.MyDocuments.Count - 1
@@ -530,7 +530,7 @@ Partial Module Basic
             Dim MyDocumentName As String = ""
             Dim MyDocumentSource As String = ""
             Dim MyDocumentArrayIndex As Integer = -1
-            Dim selectedDocument_ As MyDataClass.MyDocumentClass
+            Dim selectedDocument_ As MyDataClass.MyDocumentClass = Nothing
 
 
             For i As Integer = 0 To My.Application.MyDocuments.Count - 1
@@ -643,7 +643,7 @@ Partial Module Basic
             Dim MyDocumentName As String = ""
             Dim MyDocumentSource As String = ""
             Dim MyDocumentArrayIndex As Integer = -1
-            Dim selectedDocument_ As MyDataClass.MyDocumentClass
+            Dim selectedDocument_ As MyDataClass.MyDocumentClass = Nothing
 
 
             For i As Integer = 0 To My.Application.MyDocuments.Count - 1
