@@ -207,11 +207,12 @@ Partial Module Basic
                     myDocumentSource = SelectedDocument.DocumentSource
 
                     ' Kontrola ci je casovy krok konstantny
-                    Dim TimeDeltaA = CDate(SelectedDocument.Document.Rows(0).Item(0))
-                    ' The reference step comes from rows 0 and 1, so the series needs at least two
-                    ' rows. With fewer rows the row index is out of range and the whole call
-                    ' fails.
-                    Dim TimeDeltaB = CDate(SelectedDocument.Document.Rows(1).Item(0))
+                    Dim TimeDeltaA As Date = Nothing
+                    ' The reference step comes from rows 0 and 1, so it is read only when the series
+                    ' has at least two rows. With fewer rows there is no step to compare and the
+                    ' series stays True.
+                    Dim TimeDeltaB As Date = Nothing
+                    If SelectedDocument.Document.Rows.Count > 1 Then TimeDeltaA = CDate(SelectedDocument.Document.Rows(0).Item(0)) : TimeDeltaB = CDate(SelectedDocument.Document.Rows(1).Item(0))
                     Dim TimeDelta0 = TimeDeltaB - TimeDeltaA
 
                     Dim MyTrue As Boolean = True
@@ -621,7 +622,7 @@ Partial Module Basic
                     For j = 0 To SelectedDocument.Document.Rows.Count - 1
                         ' Item returns Object, so the comparison with 0 is resolved at run time
                         ' against whatever type column 1 holds.
-                        If SelectedDocument.Document.Rows(j).Item(1) = 0 Then ZeroValues += 1
+                        If Not IsDBNull(SelectedDocument.Document.Rows(j).Item(1)) AndAlso SelectedDocument.Document.Rows(j).Item(1) = 0 Then ZeroValues += 1
                     Next
 
 
