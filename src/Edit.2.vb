@@ -28,7 +28,7 @@ Public Function Edit_Update_Minus(ByVal SelectedDocuments As List(Of Integer)) A
     ' IDs are added to the result in the order of SelectedDocuments. A selection that yields no
     ' rows adds nothing.
     For i = 0 To SelectedDocuments.Count - 1
-        Dim MyDoc As MyDataClass.MyDocumentClass
+        Dim MyDoc As MyDataClass.MyDocumentClass = Nothing
 
         '"prazdny" time series, ktory naplnime datumami a hodnotami
         Dim NewSeries As New DataTable
@@ -157,7 +157,7 @@ Public Function Edit_Update_Krat(ByVal SelectedDocuments As List(Of Integer)) As
     Dim mainWin As MainWindow = DirectCast(Application.Current.MainWindow, MainWindow)
 
     For i = 0 To SelectedDocuments.Count - 1
-        Dim MyDoc As MyDataClass.MyDocumentClass
+        Dim MyDoc As MyDataClass.MyDocumentClass = Nothing
 
         '"prazdny" time series, ktory naplnime datumami a hodnotami
         Dim NewSeries As New DataTable
@@ -275,7 +275,7 @@ Public Function Edit_Update_Deleno(ByVal SelectedDocuments As List(Of Integer)) 
     Dim mainWin As MainWindow = DirectCast(Application.Current.MainWindow, MainWindow)
 
     For i = 0 To SelectedDocuments.Count - 1
-        Dim MyDoc As MyDataClass.MyDocumentClass
+        Dim MyDoc As MyDataClass.MyDocumentClass = Nothing
 
         '"prazdny" time series, ktory naplnime datumami a hodnotami
         Dim NewSeries As New DataTable
@@ -384,7 +384,7 @@ Public Function Edit_Math_1_value(ByVal SelectedDocuments As List(Of Integer)) A
     ' There is no prompt, so unlike the arithmetic edits this always returns a list, possibly
     ' empty.
     For i = 0 To SelectedDocuments.Count - 1
-        Dim MyDoc As MyDataClass.MyDocumentClass
+        Dim MyDoc As MyDataClass.MyDocumentClass = Nothing
 
         '"prazdny" time series, ktory naplnime datumami a hodnotami
         Dim NewSeries As New DataTable
@@ -495,7 +495,7 @@ Public Function Edit_Math_Sin(ByVal SelectedDocuments As List(Of Integer)) As Li
 
     ' There is no input value to validate, so this never returns Nothing.
     For i = 0 To SelectedDocuments.Count - 1
-        Dim MyDoc As MyDataClass.MyDocumentClass
+        Dim MyDoc As MyDataClass.MyDocumentClass = Nothing
 
         '"prazdny" time series, ktory naplnime datumami a hodnotami
         Dim NewSeries As New DataTable
@@ -607,7 +607,7 @@ Public Function Edit_Math_Cos(ByVal SelectedDocuments As List(Of Integer)) As Li
 
     ' This behaves like the sine edit: no prompt and one new document per usable series.
     For i = 0 To SelectedDocuments.Count - 1
-        Dim MyDoc As MyDataClass.MyDocumentClass
+        Dim MyDoc As MyDataClass.MyDocumentClass = Nothing
 
         '"prazdny" time series, ktory naplnime datumami a hodnotami
         Dim NewSeries As New DataTable
