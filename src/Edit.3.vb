@@ -27,7 +27,7 @@ Partial Module Edit
             Dim documentsource As String = ""
             Dim pozicia As Integer = -1
 
-            Dim selecteddocument As MyDataClass.MyDocumentClass
+            Dim selecteddocument As MyDataClass.MyDocumentClass = Nothing
 
             ' Lookup stops at the first document with a matching ID. An ID with no match produces
             ' no new series and no message.
@@ -123,7 +123,7 @@ Partial Module Edit
             Dim documentsource As String = ""
             Dim pozicia As Integer = -1
 
-            Dim selecteddocument As MyDataClass.MyDocumentClass
+            Dim selecteddocument As MyDataClass.MyDocumentClass = Nothing
 
             For j As Integer = 0 To My.Application.MyDocuments.Count - 1
                 If My.Application.MyDocuments.Item(j).DocumentID = SelectedDocuments.Item(i) Then
