@@ -38,7 +38,7 @@ Partial Module Edit
             Dim DocumentName As String = ""
             Dim DocumentSource As String = ""
             Dim Index As Integer = -1
-            Dim ObserverDocument As MyDataClass.MyDocumentClass
+            Dim ObserverDocument As MyDataClass.MyDocumentClass = Nothing
             ' Linear search by DocumentID; the first matching document wins.
             For i As Integer = 0 To My.Application.MyDocuments.Count - 1
                 If My.Application.MyDocuments(i).DocumentID = SelectedDocuments(d) Then
