@@ -34,14 +34,14 @@ Partial Module Edit
             Dim OutputDate As New DataColumn("Date")
             OutputDate.DataType = System.Type.GetType("System.DateTime")
             TempOutputDT.Columns.Add(OutputDate)
-            Dim OutputHodnota As New DataColumn("Length")
+            Dim OutputHodnota As New DataColumn("Value")
             OutputHodnota.DataType = System.Type.GetType("System.Decimal")
             TempOutputDT.Columns.Add(OutputHodnota)
             Dim OutputZdroj As String = ""
             Dim OutputNazov As String = ""
             Dim OutputIndex As Integer = -1
 
-            Dim MyDocument As MyDataClass.MyDocumentClass
+            Dim MyDocument As MyDataClass.MyDocumentClass = Nothing
             ' The first document with a matching DocumentID is used.
             For i2 As Integer = 0 To My.Application.MyDocuments.Count - 1 Step 1
                 If My.Application.MyDocuments(i2).DocumentID = SelectedDocuments(i) Then
