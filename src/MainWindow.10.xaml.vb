@@ -133,7 +133,7 @@ Partial Public Class MainWindow
                     oFile.DefaultExt = ".png"
                     ' Each label and pattern pair is separated by a bar, so the string must hold
                     ' an even number of parts.
-                    oFile.Filter = "Windows Bitmap (.bmp)|*.bmp|Enhanced Metafile (EMF) image format (.emf)|*.emf|Enhanced Metafile Dual (EMF-dual) image format (.emfdual)|*.emfdual|Enhanced Metafile Plus (EMF-plus) image format (.emfplus)|*.emfdual|GIF image format (.gif)|*.gif|JPEG image format (.jpeg)|*.jpeg|PNG image format (.png)|*.png|TIFF image format (.tiff)|*.tiff"
+                    oFile.Filter = "Windows Bitmap (.bmp)|*.bmp|Enhanced Metafile (EMF) image format (.emf)|*.emf|Enhanced Metafile Dual (EMF-dual) image format (.emfdual)|*.emfdual|Enhanced Metafile Plus (EMF-plus) image format (.emfplus)|*.emfplus|GIF image format (.gif)|*.gif|JPEG image format (.jpeg)|*.jpeg|PNG image format (.png)|*.png|TIFF image format (.tiff)|*.tiff"
 
                     ' Cancelling leaves the current background image as it was.
                     If oFile.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
