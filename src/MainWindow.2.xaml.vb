@@ -130,9 +130,9 @@ Partial Public Class MainWindow
                         dlg.Filter = "Text documents (.txt)|*.txt |Word documents (.doc)|*.doc |Rich text documents (.rtf)|*.rtf|Excel documents (.xls)|*.xls"
                         If dlg.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                             DirectCast(Me, System.Windows.Window).Cursor = System.Windows.Input.Cursors.Wait
-                            ' Only a path that does not exist yet is written. For an existing path
-                            ' the method goes on without writing anything.
-                            If Not File.Exists(dlg.FileName) Then
+                            ' An existing path is written only after the dialog's overwrite prompt
+                            ' has been confirmed.
+                            If Not File.Exists(dlg.FileName) OrElse dlg.OverwritePrompt Then
                                 Dim myFile As New System.IO.StreamWriter(dlg.FileName)
                                 Dim MyTable As DataTable = My.Application.MyDocuments.Item(i).Document
                                 Dim tmp As String = ""
@@ -235,7 +235,7 @@ Partial Public Class MainWindow
 
         If Not IsNothing(docIDList) Then
             For j As Integer = 0 To docIDList.Count - 1
-                Dim Document As MyDataClass.MyDocumentClass
+                Dim Document As MyDataClass.MyDocumentClass = Nothing
                 For k As Integer = 0 To My.Application.MyDocuments.Count - 1
                     ' The IDs are compared as strings, matching how ActiveDocumentChanged compares
                     ' tab tags.
@@ -280,8 +280,8 @@ Partial Public Class MainWindow
             Next
             DocumentList.Reload()
             ProcessesHistory.Reload()
-            Me.Cursor = Cursors.Arrow
         End If
+        Me.Cursor = Cursors.Arrow
 
     End Sub
 
@@ -451,7 +451,7 @@ Partial Public Class MainWindow
             Dim dlg As New System.Windows.Forms.SaveFileDialog
             dlg.Filter = ""
             dlg.DefaultExt = ".png"
-            dlg.Filter = "Windows Bitmap (.bmp)|*.bmp|Enhanced Metafile (EMF) image format (.emf)|*.emf|Enhanced Metafile Dual (EMF-dual) image format (.emfdual)|*.emfdual|Enhanced Metafile Plus (EMF-plus) image format (.emfplus)|*.emfdual|GIF image format (.gif)|*.gif|JPEG image format (.jpeg)|*.jpeg|PNG image format (.png)|*.png|TIFF image format (.tiff)|*.tiff"
+            dlg.Filter = "Windows Bitmap (.bmp)|*.bmp|Enhanced Metafile (EMF) image format (.emf)|*.emf|Enhanced Metafile Dual (EMF-dual) image format (.emfdual)|*.emfdual|Enhanced Metafile Plus (EMF-plus) image format (.emfplus)|*.emfplus|GIF image format (.gif)|*.gif|JPEG image format (.jpeg)|*.jpeg|PNG image format (.png)|*.png|TIFF image format (.tiff)|*.tiff"
             If dlg.ShowDialog() = Forms.DialogResult.OK Then
                 ' FilterIndex starts at 1, so each case number is the entry's position in the
                 ' filter string minus one. Reordering the filter entries means reordering these
