@@ -91,7 +91,7 @@ Partial Public Class MainWindow
             ' With the dialog's default AddExtension, a name typed without an extension gets .png
             ' added.
             ofd.DefaultExt = ".png"
-            ofd.Filter = "Windows Bitmap (.bmp)|*.bmp|Enhanced Metafile (EMF) image format (.emf)|*.emf|Enhanced Metafile Dual (EMF-dual) image format (.emfdual)|*.emfdual|Enhanced Metafile Plus (EMF-plus) image format (.emfplus)|*.emfdual|GIF image format (.gif)|*.gif|JPEG image format (.jpeg)|*.jpeg|PNG image format (.png)|*.png|TIFF image format (.tiff)|*.tiff"
+            ofd.Filter = "Windows Bitmap (.bmp)|*.bmp|Enhanced Metafile (EMF) image format (.emf)|*.emf|Enhanced Metafile Dual (EMF-dual) image format (.emfdual)|*.emfdual|Enhanced Metafile Plus (EMF-plus) image format (.emfplus)|*.emfplus|GIF image format (.gif)|*.gif|JPEG image format (.jpeg)|*.jpeg|PNG image format (.png)|*.png|TIFF image format (.tiff)|*.tiff"
             ' The result is OK only when a file was confirmed. Cancelling leaves BackImage
             ' unchanged.
             Dim bRet As Boolean = ofd.ShowDialog() = System.Windows.Forms.DialogResult.OK
