@@ -465,10 +465,10 @@ Partial Public Class MainWindow
                 ' to the same number. Cancel gives an empty string, which throws and is logged as
                 ' "Error".
                 Dim Value As Double = CDbl(InputBox("Set Mimimum in Selected Axis.", "Chart Settings", CStr(BackupValue)))
-                ' Only positive values that differ from the current one are applied. For example,
-                ' 10 is set, while 0 or -5 is ignored and still logged as "OK". The entry is not
-                ' compared with Maximum.
-                If Value > 0 And Value <> BackupValue Then : BackupAxis.Minimum = Value : End If
+                ' Values that differ from the current one are applied. On a logarithmic axis only
+                ' positive values are applied; 0 or -5 is ignored there and still logged as "OK".
+                ' The entry is not compared with Maximum.
+                If Value <> BackupValue And (Value > 0 Or Not BackupAxis.IsLogarithmic) Then : BackupAxis.Minimum = Value : End If
             End If
             Log_Reload("OK", "Chart.Axis.Minimum")
 
@@ -482,10 +482,10 @@ Partial Public Class MainWindow
             Dim BackupAxis As Axis = MyGetAxis()
             If IsNothing(BackupAxis) = False Then
                 Dim BackupValue As Double = BackupAxis.Maximum
-                ' Uses the same rules as the minimum: positive values only, unchanged values
-                ' skipped, and Cancel or non-numeric text reported through the Catch block.
+                ' Uses the same rules as the minimum: positive values only on a logarithmic axis,
+                ' unchanged values skipped, and Cancel or non-numeric text reported through the Catch block.
                 Dim Value As Double = CDbl(InputBox("Set Maximum in Selected Axis.", "Chart Settings", CStr(BackupValue)))
-                If Value > 0 And Value <> BackupValue Then : BackupAxis.Maximum = Value : End If
+                If Value <> BackupValue And (Value > 0 Or Not BackupAxis.IsLogarithmic) Then : BackupAxis.Maximum = Value : End If
             End If
             Log_Reload("OK", "Chart.Axis.Maximum")
 
