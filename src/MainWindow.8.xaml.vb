@@ -151,11 +151,13 @@ Partial Public Class MainWindow
         Try
             Dim l As Legend = MyGetLegend()
             If Not IsNothing(l) Then
-                ' InputBox returns an empty string when the user cancels, and that value is still
-                ' assigned, so Cancel clears the title instead of keeping it. The box always
+                ' InputBox returns an empty string when the user cancels, and that value is not
+                ' assigned, so Cancel keeps the current title. The box always
                 ' proposes "Legend Title", not the current title.
                 Dim t As String = InputBox("Type the title of legend.", "Chart Settings", "Legend Title")
-                l.Title = t
+                If t <> "" Then
+                    l.Title = t
+                End If
             End If
 
             Log_Reload("OK", "Chart.Legend.Title.Text")
