@@ -10,8 +10,8 @@ Partial Public Class MainWindow
 
     ''' <summary>
     ''' Asks for new title text, offering the current text as the default answer. Cancel and an
-    ''' empty entry both come back from InputBox as an empty string, and either one is written to
-    ''' the title as is.
+    ''' empty entry both come back from InputBox as an empty string, and either one leaves the
+    ''' title text as it was.
     ''' </summary>
     Private Sub rb_Titles_TypeText_Click(sender As Object, e As Windows.RoutedEventArgs)
         Try
@@ -19,7 +19,10 @@ Partial Public Class MainWindow
 
             If Not IsNothing(tit) Then
                 Dim v = tit.Text
-                tit.Text = InputBox("Type Title Text", "Chart Settings", v)
+                Dim typed As String = InputBox("Type Title Text", "Chart Settings", v)
+                If typed <> "" Then
+                    tit.Text = typed
+                End If
             End If
 
             ' OK is logged whenever no exception was raised. That includes the case where no title
