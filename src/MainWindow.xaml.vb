@@ -126,7 +126,7 @@ Partial Public Class MainWindow
                 ValueColumn.DataType = Type.GetType("System.Decimal")
                 MyDataTable.Columns.Add(ValueColumn)
 
-                Dim streamReader As New StreamReader(FileName)
+                Using streamReader As New StreamReader(FileName)
 
                 'Prvý riadok
                 streamReader.Read()
@@ -140,19 +140,18 @@ Partial Public Class MainWindow
                     Dim LineText As String = streamReader.ReadLine()
                     If String.IsNullOrEmpty(LineText) = False Then
                         Dim VstupnyString = LineText
-                        ' A non-empty line without a tab has no second field. The exception ends
-                        ' the whole load in the Catch below, and no document is created.
+                        ' A non-empty line without a tab has no second field, so its value stays 0.
                         Dim VystupnyString = VstupnyString.Split(Chr(9))
 
                         Dim DateValue As Date
                         Dim RealValue As Decimal
 
-                        ' Both parses use the current culture. A field that fails to parse leaves
-                        ' Date.MinValue or 0, and the row is still added with that value.
-                        Date.TryParse(VystupnyString(0), DateValue)
-                        Decimal.TryParse(VystupnyString(1), RealValue)
+                        ' Both parses use the current culture. A value that fails to parse leaves
+                        ' 0 and the row is still added, but a row whose date fails to parse is skipped.
+                        Dim DateParsed As Boolean = Date.TryParse(VystupnyString(0), DateValue)
+                        If VystupnyString.Length > 1 Then Decimal.TryParse(VystupnyString(1), RealValue)
 
-                        If IsNothing(DateValue) = False Then
+                        If DateParsed Then
                             Dim NewTableRow = MyDataTable.NewRow()
                             NewTableRow(0) = DateValue
                             NewTableRow(1) = RealValue
@@ -167,6 +166,7 @@ Partial Public Class MainWindow
                 'Zatvorenie streamReader-a
                 streamReader.Dispose()
                 streamReader.Close()
+                End Using
 
                 ' Files with 15 or fewer rows are rejected. No document, history step or pane is
                 ' created for them.
@@ -244,6 +244,7 @@ Partial Public Class MainWindow
                     'Aktualizuje zoznamy
                     DocumentList.Reload()
                     ProcessesHistory.Reload()
+                    Log_Reload("OK", "(Data.Open) File loaded (" & FileName & ").")
 
                 Else
                     Log_Reload("Error", "(Data.Open) (" & FileName & ") This data file does not contain more than 15 rows.")
@@ -256,7 +257,6 @@ Partial Public Class MainWindow
                 MessageBox.Show("Cannot open file:" & vbNewLine & FileName & vbNewLine & "An error has occurred.", "Erorr", MessageBoxButton.OK, MessageBoxImage.Error)
                 Log_Reload("Error", "(Data.Open) (" & FileName & ") An error has occurred. Cannot open file.")
             End If
-            Log_Reload("OK", "(Data.Open) File loaded (" & FileName & ").")
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
@@ -483,7 +483,7 @@ Partial Public Class MainWindow
 
                     Dim array() As String = Me.txt_Log.Text.Split(Chr(13))
                     For i = 11 To Me.txt_Log.Text.Split(Chr(13)).Length - 1 Step 1
-                        ReloadString = ReloadString & array(i)
+                        ReloadString = ReloadString & array(i) & If(i < array.Length - 1, vbCr, "")
                     Next
                     ReloadString = ReloadString & System.DateTime.Now.ToLongTimeString & vbTab & vbTab & Result & vbTab & vbTab & LogMessage & vbNewLine
                     ' Each piece from the CR split starts with the LF of its CR LF pair. This
