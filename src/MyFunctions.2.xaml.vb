@@ -53,6 +53,7 @@ Partial Public Class MyFunctions
         Dim nodeMain As Object
         For Each nodeMain In FunctionTree.Items
             Dim treeMain As TreeViewItem = FunctionTree.ItemContainerGenerator.ContainerFromItem(nodeMain)
+            If IsNothing(treeMain) Then Continue For
             ' Only the top-level items are collapsed. Nested items keep their expanded state for
             ' the next time their parent opens.
             treeMain.IsExpanded = False
