@@ -137,9 +137,9 @@ Partial Public Class myWin_Cooperation_File_CSV_CreateCSVFile
                         If chb_Enlosed.IsChecked Then
                             ' Null cells become empty fields, e.g. 1, null, "a" gives "1","","a"
                             ' quoted or 1,,a unquoted.
-                            _line = _line.ToString & Chr(34) & _tbl.Rows(_rowCnt)(_colCnt).ToString & Chr(34)
+                            _line = _line.ToString & CsvField(_tbl.Rows(_rowCnt)(_colCnt).ToString, _delimiter, True)
                         Else
-                            _line = _line.ToString & _tbl.Rows(_rowCnt)(_colCnt).ToString
+                            _line = _line.ToString & CsvField(_tbl.Rows(_rowCnt)(_colCnt).ToString, _delimiter, False)
                         End If
 
 
@@ -171,6 +171,13 @@ Partial Public Class myWin_Cooperation_File_CSV_CreateCSVFile
         ' Also restores the cursor when no table was found or no file was chosen.
         Me.Cursor = System.Windows.Input.Cursors.Arrow
     End Sub
+
+    Private Function CsvField(_value As String, _delimiter As String, _enclose As Boolean) As String
+        If _enclose OrElse _value.Contains(_delimiter) OrElse _value.Contains("""") OrElse _value.Contains(vbCr) OrElse _value.Contains(vbLf) Then
+            Return """" & _value.Replace("""", """""") & """"
+        End If
+        Return _value
+    End Function
 
 
 End Class
