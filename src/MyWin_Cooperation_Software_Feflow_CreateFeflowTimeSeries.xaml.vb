@@ -101,7 +101,7 @@ Public Class myWin_Cooperation_Software_Feflow_CreateFeflowTimeSeries
                 '*** PART TWO
                 Dim MyZero As Date = CType(Me.dtp_ZeroTime.Value, Date)
 
-                Dim WriteToFile5 As New IO.StreamWriter(MyFeflowSaveFileDialog.FileName)
+                Using WriteToFile5 As New IO.StreamWriter(MyFeflowSaveFileDialog.FileName)
 
                 ' Index i pairs each table with SeriesList(i), so names only line up while every
                 ' series matches exactly one loaded document.
@@ -136,6 +136,7 @@ Public Class myWin_Cooperation_Software_Feflow_CreateFeflowTimeSeries
                 WriteToFile5.WriteLine("END")
                 WriteToFile5.Close()
                 WriteToFile5.Dispose()
+                End Using
 
                 Dim TheApp As MainWindow = CType(Application.Current.MainWindow, MainWindow)
                 TheApp.Log_Reload("OK", "Cooperation.Software.Feflow.CreateFeflowTimeSeries")
