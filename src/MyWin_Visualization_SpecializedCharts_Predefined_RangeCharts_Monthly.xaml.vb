@@ -79,7 +79,7 @@ Public Class MyWin_Visualization_SpecializedCharts_Predefined_RangeCharts_Monthl
                 ' The first document whose name matches wins, so name lookups assume document
                 ' names are unique. If none matches, selectedDocument stays Nothing, the table
                 ' stays empty and no document is created for this entry.
-                Dim selectedDocument As MyDataClass.MyDocumentClass
+                Dim selectedDocument As MyDataClass.MyDocumentClass = Nothing
                 For x = 0 To My.Application.MyDocuments.Count - 1
                     If My.Application.MyDocuments(x).DocumentName = ListSelectedDoc(i) Then
                         selectedDocument = My.Application.MyDocuments(x)
@@ -248,7 +248,7 @@ Public Class MyWin_Visualization_SpecializedCharts_Predefined_RangeCharts_Monthl
                 ' Must match the legend name added above.
                 chart.Series(i).Legend = "Main Legend"
 
-                Dim selectedDataTable As DataTable
+                Dim selectedDataTable As DataTable = New DataTable
                 For ii = 0 To My.Application.MyDocuments.Count - 1
                     If My.Application.MyDocuments(ii).DocumentName = ListSelectedDoc(i) Then
                         selectedDataTable = My.Application.MyDocuments(ii).Document
