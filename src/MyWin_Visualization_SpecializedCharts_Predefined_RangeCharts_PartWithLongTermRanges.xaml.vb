@@ -236,11 +236,13 @@ Public Class MyWin_Visualization_SpecializedCharts_Predefined_RangeCharts_PartWi
 
                      For j = 0 To 365
 
-                        ' Zero doubles as "no value yet". A row value of 0 therefore resets the
-                        ' accumulator instead of taking part in the comparison.
+                        ' The flag marks the first row of the bucket, so a row value of 0 takes
+                        ' part in the comparison like any other value.
                         Dim myValue1 As Decimal = 0
 
                         Dim myValue2 As Decimal = 0
+
+                        Dim hasValue As Boolean = False
 
                         For k = 0 To SourceRangeDocument.Document.Rows.Count - 1
 
@@ -252,21 +254,22 @@ Public Class MyWin_Visualization_SpecializedCharts_Predefined_RangeCharts_PartWi
                            ' example, 1 February is day 32 and lands in slot 31.
                            If myDate.DayOfYear > j And myDate.DayOfYear <= j + 1 Then
 
-                              If myValue1 = 0 Then myValue1 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
+                              If Not hasValue Then myValue1 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
 
                               If myValue1 > SourceRangeDocument.Document.Rows.Item(k).Item(1) Then myValue1 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
 
-                              If myValue2 = 0 Then myValue2 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
+                              If Not hasValue Then myValue2 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
 
                               If myValue2 < SourceRangeDocument.Document.Rows.Item(k).Item(1) Then myValue2 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
+
+                              hasValue = True
 
                            End If
 
                         Next k
 
-                        ' A bucket with no rows, or whose min or max ends as 0, keeps the array
-                        ' default of 0 for both bounds.
-                        If Not myValue1 = 0 And Not myValue2 = 0 Then
+                        ' A bucket with no rows keeps the array default of 0 for both bounds.
+                        If hasValue Then
 
                            rangeValueMin(j) = myValue1 : rangeValueMax(j) = myValue2
 
@@ -292,6 +295,8 @@ Public Class MyWin_Visualization_SpecializedCharts_Predefined_RangeCharts_PartWi
 
                         Dim myValue2 As Decimal = 0
 
+                        Dim hasValue As Boolean = False
+
                         For k = 0 To SourceRangeDocument.Document.Rows.Count - 1
 
                            Dim myDate As Date = SourceRangeDocument.Document.Rows.Item(k).Item(0)
@@ -300,19 +305,21 @@ Public Class MyWin_Visualization_SpecializedCharts_Predefined_RangeCharts_PartWi
                            ' date always maps to the slot it was counted in.
                            If DatePart(DateInterval.WeekOfYear, myDate) > j And DatePart(DateInterval.WeekOfYear, myDate) <= j + 1 Then
 
-                              If myValue1 = 0 Then myValue1 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
+                              If Not hasValue Then myValue1 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
 
                               If myValue1 > SourceRangeDocument.Document.Rows.Item(k).Item(1) Then myValue1 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
 
-                              If myValue2 = 0 Then myValue2 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
+                              If Not hasValue Then myValue2 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
 
                               If myValue2 < SourceRangeDocument.Document.Rows.Item(k).Item(1) Then myValue2 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
+
+                              hasValue = True
 
                            End If
 
                         Next k
 
-                        If Not myValue1 = 0 And Not myValue2 = 0 Then
+                        If hasValue Then
 
                            rangeValueMin(j) = myValue1 : rangeValueMax(j) = myValue2
 
@@ -337,25 +344,29 @@ Public Class MyWin_Visualization_SpecializedCharts_Predefined_RangeCharts_PartWi
 
                         Dim myValue2 As Decimal = 0
 
+                        Dim hasValue As Boolean = False
+
                         For k = 0 To SourceRangeDocument.Document.Rows.Count - 1
 
                            Dim myDate As Date = SourceRangeDocument.Document.Rows.Item(k).Item(0)
 
                            If myDate.Month > j And myDate.Month <= j + 1 Then
 
-                              If myValue1 = 0 Then myValue1 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
+                              If Not hasValue Then myValue1 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
 
                               If myValue1 > SourceRangeDocument.Document.Rows.Item(k).Item(1) Then myValue1 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
 
-                              If myValue2 = 0 Then myValue2 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
+                              If Not hasValue Then myValue2 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
 
                               If myValue2 < SourceRangeDocument.Document.Rows.Item(k).Item(1) Then myValue2 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
+
+                              hasValue = True
 
                            End If
 
                         Next k
 
-                        If Not myValue1 = 0 And Not myValue2 = 0 Then
+                        If hasValue Then
 
                            rangeValueMin(j) = myValue1 : rangeValueMax(j) = myValue2
 
@@ -379,19 +390,23 @@ Public Class MyWin_Visualization_SpecializedCharts_Predefined_RangeCharts_PartWi
 
                      Dim myValue2 As Decimal = 0
 
+                     Dim hasValue As Boolean = False
+
                      For k = 0 To SourceRangeDocument.Document.Rows.Count - 1
 
-                        If myValue1 = 0 Then myValue1 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
+                        If Not hasValue Then myValue1 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
 
                         If myValue1 > SourceRangeDocument.Document.Rows.Item(k).Item(1) Then myValue1 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
 
-                        If myValue2 = 0 Then myValue2 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
+                        If Not hasValue Then myValue2 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
 
                         If myValue2 < SourceRangeDocument.Document.Rows.Item(k).Item(1) Then myValue2 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
 
+                        hasValue = True
+
                      Next k
 
-                     If Not myValue1 = 0 And Not myValue2 = 0 Then
+                     If hasValue Then
 
                         rangeValueMin(0) = myValue1 : rangeValueMax(0) = myValue2
 
@@ -653,25 +668,29 @@ Public Class MyWin_Visualization_SpecializedCharts_Predefined_RangeCharts_PartWi
 
                         Dim myValue2 As Decimal = 0
 
+                        Dim hasValue As Boolean = False
+
                         For k = 0 To SourceRangeDocument.Document.Rows.Count - 1
 
                            Dim myDate As Date = SourceRangeDocument.Document.Rows.Item(k).Item(0)
 
                            If myDate.DayOfYear > j And myDate.DayOfYear <= j + 1 Then
 
-                              If myValue1 = 0 Then myValue1 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
+                              If Not hasValue Then myValue1 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
 
                               If myValue1 > SourceRangeDocument.Document.Rows.Item(k).Item(1) Then myValue1 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
 
-                              If myValue2 = 0 Then myValue2 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
+                              If Not hasValue Then myValue2 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
 
                               If myValue2 < SourceRangeDocument.Document.Rows.Item(k).Item(1) Then myValue2 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
+
+                              hasValue = True
 
                            End If
 
                         Next k
 
-                        If Not myValue1 = 0 And Not myValue2 = 0 Then
+                        If hasValue Then
 
                            rangeValueMin(j) = myValue1 : rangeValueMax(j) = myValue2
 
@@ -695,25 +714,29 @@ Public Class MyWin_Visualization_SpecializedCharts_Predefined_RangeCharts_PartWi
 
                         Dim myValue2 As Decimal = 0
 
+                        Dim hasValue As Boolean = False
+
                         For k = 0 To SourceRangeDocument.Document.Rows.Count - 1
 
                            Dim myDate As Date = SourceRangeDocument.Document.Rows.Item(k).Item(0)
 
                            If DatePart(DateInterval.WeekOfYear, myDate) > j And DatePart(DateInterval.WeekOfYear, myDate) <= j + 1 Then
 
-                              If myValue1 = 0 Then myValue1 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
+                              If Not hasValue Then myValue1 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
 
                               If myValue1 > SourceRangeDocument.Document.Rows.Item(k).Item(1) Then myValue1 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
 
-                              If myValue2 = 0 Then myValue2 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
+                              If Not hasValue Then myValue2 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
 
                               If myValue2 < SourceRangeDocument.Document.Rows.Item(k).Item(1) Then myValue2 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
+
+                              hasValue = True
 
                            End If
 
                         Next k
 
-                        If Not myValue1 = 0 And Not myValue2 = 0 Then
+                        If hasValue Then
 
                            rangeValueMin(j) = myValue1 : rangeValueMax(j) = myValue2
 
@@ -737,25 +760,29 @@ Public Class MyWin_Visualization_SpecializedCharts_Predefined_RangeCharts_PartWi
 
                         Dim myValue2 As Decimal = 0
 
+                        Dim hasValue As Boolean = False
+
                         For k = 0 To SourceRangeDocument.Document.Rows.Count - 1
 
                            Dim myDate As Date = SourceRangeDocument.Document.Rows.Item(k).Item(0)
 
                            If myDate.Month > j And myDate.Month <= j + 1 Then
 
-                              If myValue1 = 0 Then myValue1 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
+                              If Not hasValue Then myValue1 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
 
                               If myValue1 > SourceRangeDocument.Document.Rows.Item(k).Item(1) Then myValue1 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
 
-                              If myValue2 = 0 Then myValue2 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
+                              If Not hasValue Then myValue2 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
 
                               If myValue2 < SourceRangeDocument.Document.Rows.Item(k).Item(1) Then myValue2 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
+
+                              hasValue = True
 
                            End If
 
                         Next k
 
-                        If Not myValue1 = 0 And Not myValue2 = 0 Then
+                        If hasValue Then
 
                            rangeValueMin(j) = myValue1 : rangeValueMax(j) = myValue2
 
@@ -777,19 +804,23 @@ Public Class MyWin_Visualization_SpecializedCharts_Predefined_RangeCharts_PartWi
 
                      Dim myValue2 As Decimal = 0
 
+                     Dim hasValue As Boolean = False
+
                      For k = 0 To SourceRangeDocument.Document.Rows.Count - 1
 
-                        If myValue1 = 0 Then myValue1 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
+                        If Not hasValue Then myValue1 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
 
                         If myValue1 > SourceRangeDocument.Document.Rows.Item(k).Item(1) Then myValue1 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
 
-                        If myValue2 = 0 Then myValue2 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
+                        If Not hasValue Then myValue2 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
 
                         If myValue2 < SourceRangeDocument.Document.Rows.Item(k).Item(1) Then myValue2 = SourceRangeDocument.Document.Rows.Item(k).Item(1)
 
+                        hasValue = True
+
                      Next k
 
-                     If Not myValue1 = 0 And Not myValue2 = 0 Then
+                     If hasValue Then
 
                         rangeValueMin(0) = myValue1 : rangeValueMax(0) = myValue2
 
