@@ -70,6 +70,7 @@ Partial Public Class WindowContent
             WF_Graph.DataBind()
 
         Catch ex As Exception
+            System.Windows.MessageBox.Show(ex.Message)
         End Try
 
     End Sub
@@ -102,7 +103,7 @@ Partial Public Class WindowContent
             Next
 
         Catch ex As Exception
-
+            System.Windows.MessageBox.Show(ex.Message)
         End Try
 
     End Sub
@@ -303,11 +304,13 @@ Partial Public Class WindowContent
         Dim result As System.Windows.Forms.DialogResult = savefiledialog1.ShowDialog()
         If result = System.Windows.Forms.DialogResult.OK Then
             Cursor = System.Windows.Input.Cursors.Wait
+            Try
             Dim File As String = savefiledialog1.FileName
-            ' An existing file is never overwritten. The dialog then closes with nothing written
-            ' and no message.
-            If (Not System.IO.File.Exists(File)) Then
+            ' An existing file is overwritten only after the dialog's overwrite prompt has been
+            ' confirmed.
+            If (Not System.IO.File.Exists(File)) OrElse savefiledialog1.OverwritePrompt Then
                 Dim sw As StreamWriter = New StreamWriter(File)
+                Try
                 ' The table goes through the clipboard, so whatever the user had copied before is
                 ' replaced, and the clipboard is left empty after writing.
                 grd_Data.SelectAllCells()
@@ -319,9 +322,15 @@ Partial Public Class WindowContent
                 sw.Write(System.Windows.Clipboard.GetText())
                 System.Windows.Clipboard.Clear()
                 sw.Flush()
+                Finally
                 sw.Close()
+                End Try
             End If
+            Catch ex As Exception
+                System.Windows.MessageBox.Show(ex.Message, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+            Finally
             Cursor = System.Windows.Input.Cursors.Arrow
+            End Try
         End If
     End Sub
 
