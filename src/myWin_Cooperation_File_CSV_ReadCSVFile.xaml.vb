@@ -62,6 +62,7 @@ Partial Public Class myWin_Cooperation_File_CSV_ReadCSVFile
         'Overenie zadaného hľadania
         If cb_Delimiter.SelectedIndex < 0 Then Forms.MessageBox.Show("Define column delimiter.", "Error", Forms.MessageBoxButtons.OK, Forms.MessageBoxIcon.Error) : Exit Sub
         If String.IsNullOrEmpty(File) Then Forms.MessageBox.Show("Select a file.", "Error", Forms.MessageBoxButtons.OK, Forms.MessageBoxIcon.Error) : Exit Sub
+        If cb_Delimiter.SelectedIndex = 4 AndAlso String.IsNullOrEmpty(txt_UserDefined.Text) Then Forms.MessageBox.Show("Define column delimiter.", "Error", Forms.MessageBoxButtons.OK, Forms.MessageBoxIcon.Error) : Exit Sub
         Dim MyProgres As Integer
         Me.Cursor = Cursors.Wait
 
@@ -133,6 +134,7 @@ Partial Public Class myWin_Cooperation_File_CSV_ReadCSVFile
         Catch ex As Exception
             Forms.MessageBox.Show(ex.Message, "Error", Forms.MessageBoxButtons.OK, Forms.MessageBoxIcon.Error)
         End Try
+        parser.Close()
         'Zobrazenie
         If Not IsNothing(Tabulka) Then
             Me.Tabulka = Tabulka
@@ -181,8 +183,8 @@ Partial Public Class myWin_Cooperation_File_CSV_ReadCSVFile
         End If
         If cb_ValueColumn.SelectedIndex < 0 Then System.Windows.Forms.MessageBox.Show("Select Value column.", "Error", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error) : Exit Sub
 
-        ' This check compares only the single-date picker with the value picker.
-        If cb_DateColumn.SelectedItem = cb_ValueColumn.SelectedItem Then System.Windows.Forms.MessageBox.Show("Selected Date and Value column cannot be the same.", "Error", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error) : Exit Sub
+        ' This check compares the date picker of the selected mode with the value picker.
+        If (rb_OnlyDate.IsChecked = True AndAlso cb_DateColumn.SelectedItem = cb_ValueColumn.SelectedItem) OrElse (rb_OnlyDate.IsChecked <> True AndAlso cb_DateColumn1.SelectedItem = cb_ValueColumn.SelectedItem) Then System.Windows.Forms.MessageBox.Show("Selected Date and Value column cannot be the same.", "Error", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error) : Exit Sub
 
         '   Spracovanie CSV súboru
         Me.Cursor = Cursors.Wait
@@ -234,29 +236,31 @@ Partial Public Class myWin_Cooperation_File_CSV_ReadCSVFile
             ' defaults when it fails.
             Dim MyDateTime As Date = Nothing
             Dim MyVal As Decimal = Nothing
+            Dim DateOK As Boolean = False
+            Dim ValOK As Boolean = False
 
 
             If rb_OnlyDate.IsChecked = True Then
-                Date.TryParse(Tabulka.Rows(i)(DateColumn_Index), MyDateTime)
+                DateOK = Date.TryParse(Tabulka.Rows(i)(DateColumn_Index).ToString, MyDateTime)
             Else
                 If rb_DateTime.IsChecked = True Then
                     ' The date and time cells are joined with a space, so "14:30" in the time
                     ' column is appended after the date text. Both Date.TryParse and
                     ' Decimal.TryParse use the current culture.
-                    Date.TryParse(Tabulka.Rows(i)(DateColumn_Date_Index) & " " & Tabulka.Rows(i)(DateColumn_Time_Index), MyDateTime)
+                    DateOK = Date.TryParse(Tabulka.Rows(i)(DateColumn_Date_Index).ToString & " " & Tabulka.Rows(i)(DateColumn_Time_Index).ToString, MyDateTime)
                 End If
             End If
-            Decimal.TryParse(Tabulka.Rows(i)(ValueColumn_Index), MyVal)
+            ValOK = Decimal.TryParse(Tabulka.Rows(i)(ValueColumn_Index).ToString, MyVal)
 
             'Vloženie udajov do dátovej tabuľky
             Dim dr As DataRow = Export.NewRow()
 
-            ' IsNothing is always False for these value types, so both cells are always set. A row
-            ' that fails to parse gets Date.MinValue and 0 and is still exported.
-            If Not IsNothing(MyDateTime) Then dr(0) = MyDateTime
-            If Not IsNothing(MyVal) Then dr(1) = MyVal
+            ' A value that fails to parse leaves its cell empty, and a row whose date fails to
+            ' parse, such as a header line, is left out.
+            If DateOK Then dr(0) = MyDateTime
+            If ValOK Then dr(1) = MyVal
 
-            Export.Rows.Add(dr)
+            If DateOK Then Export.Rows.Add(dr)
         Next
 
         'Vytovrenie záznamu o dokumente ---------------------------------------------------------------------
