@@ -256,15 +256,15 @@ Public Class myWin_Edit_Combine
                                 Case 9
                                     ' The power is computed in Double and then stored in the
                                     ' Decimal column.
-                                    drnd(1) = Adata ^ BData
+                                    drnd(1) = FiniteOrNull(Adata ^ BData)
                                 Case 10
-                                    drnd(1) = Adata ^ (1 / BData)
+                                    drnd(1) = FiniteOrNull(Adata ^ (1 / BData))
                                 Case 11
                                     drnd(1) = Adata Mod BData
                                 Case 12
-                                    drnd(1) = Math.Log(Adata, BData)
+                                    drnd(1) = FiniteOrNull(Math.Log(Adata, BData))
                             End Select
-                            noveData.Rows.Add(drnd)
+                            If Not IsDBNull(drnd(1)) Then noveData.Rows.Add(drnd)
                         End If
                     Next
                 ElseIf rb_AnotB.IsChecked = True Then
@@ -419,15 +419,15 @@ Public Class myWin_Edit_Combine
                                     Case 8
                                         drnd(1) = Adata / BData
                                     Case 9
-                                        drnd(1) = Adata ^ BData
+                                        drnd(1) = FiniteOrNull(Adata ^ BData)
                                     Case 10
-                                        drnd(1) = Adata ^ (1 / BData)
+                                        drnd(1) = FiniteOrNull(Adata ^ (1 / BData))
                                     Case 11
                                         drnd(1) = Adata Mod BData
                                     Case 12
-                                        drnd(1) = Math.Log(Adata, BData)
+                                        drnd(1) = FiniteOrNull(Math.Log(Adata, BData))
                                 End Select
-                                noveData.Rows.Add(drnd)
+                                If Not IsDBNull(drnd(1)) Then noveData.Rows.Add(drnd)
                             End If
 
                         End If
@@ -501,6 +501,11 @@ Public Class myWin_Edit_Combine
             Me.Close()
         End If
     End Sub
+
+    Private Function FiniteOrNull(ByVal v As Double) As Object
+        If Double.IsNaN(v) OrElse Double.IsInfinity(v) Then Return DBNull.Value
+        Return v
+    End Function
 
     ''' <summary>
     ''' Panel visibility follows the mode: only "A and B" and "A or B" use the function.
