@@ -74,9 +74,9 @@ Public Class myWin_Edit_Gaps_Fill
         RecalculateSpan()
     End Sub
     Private Sub txt_Span_S_PreviewKeyUp(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles txt_Span_S.PreviewKeyUp
-        ' Only the seconds box has this check. Any key other than a digit, including Backspace,
-        ' undoes the last edit.
-        If (e.Key >= Key.D0 And e.Key <= Key.D9) Or (e.Key >= Key.NumPad0 And e.Key <= Key.NumPad9) Then
+        ' Only the seconds box has this check. Any key other than a digit or an editing or
+        ' navigation key undoes the last edit.
+        If (e.Key >= Key.D0 And e.Key <= Key.D9) Or (e.Key >= Key.NumPad0 And e.Key <= Key.NumPad9) Or e.Key = Key.Back Or e.Key = Key.Delete Or e.Key = Key.Tab Or e.Key = Key.Home Or e.Key = Key.End Or e.Key = Key.Left Or e.Key = Key.Right Or e.Key = Key.Up Or e.Key = Key.Down Then
             RecalculateSpan()
         Else
             txt_Span_S.Undo()
@@ -113,8 +113,12 @@ Public Class myWin_Edit_Gaps_Fill
         End If
         ' The TimeSpan constructor normalises overflowing parts. Example: 0 d, 25 h, 90 min, 0 s
         ' becomes 1.02:30:00.
-        Dim time As New TimeSpan(CInt(txt_Span_D.Text), CInt(txt_Span_H.Text), CInt(txt_Span_M.Text), CInt(txt_Span_S.Text))
-        lbl_ResultTimeSpan.Content = time
+        Try
+            Dim time As New TimeSpan(CInt(txt_Span_D.Text), CInt(txt_Span_H.Text), CInt(txt_Span_M.Text), CInt(txt_Span_S.Text))
+            lbl_ResultTimeSpan.Content = time
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+        End Try
     End Sub
     Private Sub Button2_Click(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles Button2.Click
         Me.Close()
@@ -165,10 +169,14 @@ Public Class myWin_Edit_Gaps_Fill
         ' If TryParse fails, count_Int stays 0, which is treated as no range limit.
         Integer.TryParse(txt_Data.Text, count_Int)
 
-        ' A zero step must be rejected here. Otherwise actDate never advances and the fill loop
-        ' below never ends.
-        If TimeStep.TotalDays = 0 Then
+        ' A zero or negative step must be rejected here. Otherwise actDate never moves forward and
+        ' the fill loop below never ends.
+        If TimeStep.TotalDays <= 0 Then
             MessageBox.Show("Define the time step for filling the gaps in the time series.", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+            Exit Sub
+        End If
+        If FillMethod = 3 AndAlso Not IsNumeric(txt_Data.Text) Then
+            MessageBox.Show("Write the user defined value.", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
             Exit Sub
         End If
 
@@ -265,8 +273,8 @@ Public Class myWin_Edit_Gaps_Fill
                                     ElseIf FillMethod = 2 Then
                                         newRow.Item(1) = 0
                                     ElseIf FillMethod = 3 Then
-                                        ' The user value is converted once per generated row. Text
-                                        ' that CDec cannot convert raises an exception.
+                                        ' The user value is converted once per generated row. Its
+                                        ' text was checked before the fill started.
                                         newRow.Item(1) = CDec(txt_Data.Text)
                                     ElseIf FillMethod = 0 Then
                                         If flagFill Then
