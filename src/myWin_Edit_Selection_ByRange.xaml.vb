@@ -74,23 +74,24 @@ Public ID As Integer = -1
             Scroll_Start.Maximum = My.Application.MyDocuments(ID).Document.Rows.Count - 1
             lbl_Start.Content = My.Application.MyDocuments(ID).Document.Rows(0)(0)
 
-            ' Both sliders start at row 0, so the range is a single row until one is moved.
+            ' Start sits at row 0 and end at the last row, so the range is the whole series until one is moved.
             Scroll_Start.Value = 0
-            Scroll_End.Value = 0
+            Scroll_End.Value = Scroll_End.Maximum
         End If
 
     End Sub
 
     Private Sub Scroll_Start_Scroll(sender As Object, e As System.Windows.Controls.Primitives.ScrollEventArgs) Handles Scroll_Start.Scroll
-        ' Keeps the two sliders off the same row. End moves forward one if there is room;
-        ' otherwise start moves back one. With 100 rows (max 99), start dragged onto end at 99
-        ' becomes 98.
-        If Math.Round(Scroll_Start.Value) = Math.Round(Scroll_End.Value) Then
+        ' Keeps start before end. End moves to one past start if there is room;
+        ' otherwise end goes to the last row and start to the one before it. With 100 rows
+        ' (max 99), start dragged onto end at 99 becomes 98.
+        If Math.Round(Scroll_Start.Value) >= Math.Round(Scroll_End.Value) Then
 
-            If Math.Round(Scroll_End.Value) + 1 <= Math.Round(Scroll_End.Maximum) Then
-                Scroll_End.Value = Math.Round(Scroll_End.Value) + 1
+            If Math.Round(Scroll_Start.Value) + 1 <= Math.Round(Scroll_End.Maximum) Then
+                Scroll_End.Value = Math.Round(Scroll_Start.Value) + 1
             Else
-                Scroll_Start.Value = Math.Round(Scroll_Start.Value) - 1
+                Scroll_End.Value = Math.Round(Scroll_End.Maximum)
+                Scroll_Start.Value = Math.Round(Scroll_End.Maximum) - 1
             End If
         End If
 
@@ -107,11 +108,11 @@ Public ID As Integer = -1
     End Sub
 
     Private Sub Scroll_End_Scroll(sender As Object, e As System.Windows.Controls.Primitives.ScrollEventArgs) Handles Scroll_End.Scroll
-        ' When end lands on start, start steps back one; at start 0, end is set to 1 instead.
-        If Math.Round(Scroll_End.Value) = Math.Round(Scroll_Start.Value) Then
+        ' When end lands on or before start, start moves to the row before end; at end 0, end is set to 1 instead.
+        If Math.Round(Scroll_End.Value) <= Math.Round(Scroll_Start.Value) Then
 
-            If Scroll_Start.Value <> 0 Then
-                Scroll_Start.Value = Math.Round(Scroll_Start.Value) - 1
+            If Math.Round(Scroll_End.Value) <> 0 Then
+                Scroll_Start.Value = Math.Round(Scroll_End.Value) - 1
             Else
                 Scroll_Start.Value = 0
                 Scroll_End.Value = 1
@@ -161,10 +162,11 @@ Public ID As Integer = -1
     End Sub
 
     ''' <summary>
-    ''' Also called from F5 with Nothing arguments; neither argument is read. ID must already be a
-    ''' valid index.
+    ''' Also called from F5 with Nothing arguments; neither argument is read. Does nothing when
+    ''' ID is -1.
     ''' </summary>
     Private Sub Button2_Click(sender As Object, e As System.Windows.RoutedEventArgs) Handles Button2.Click
+        If ID = -1 Then Return
         Me.Cursor = Cursors.Wait
 
         Dim mainWin As MainWindow = System.Windows.Application.Current.MainWindow
