@@ -121,9 +121,9 @@ Public Class myWin_Edit_ShiftInTime
     End Sub
 
     Private Sub txt_Span_S_PreviewKeyUp(sender As Object, e As KeyEventArgs) Handles txt_Span_S.PreviewKeyUp
-        ' Only digit keys on the main row or the keypad keep an edit in the seconds box. Releasing
-        ' any other key calls Undo on that box.
-        If (e.Key >= Key.D0 And e.Key <= Key.D9) Or (e.Key >= Key.NumPad0 And e.Key <= Key.NumPad9) Then
+        ' Digit keys on the main row or the keypad, Backspace, Delete, Tab and the navigation keys
+        ' keep an edit in the seconds box. Releasing any other key calls Undo on that box.
+        If (e.Key >= Key.D0 And e.Key <= Key.D9) Or (e.Key >= Key.NumPad0 And e.Key <= Key.NumPad9) Or e.Key = Key.Back Or e.Key = Key.Delete Or e.Key = Key.Tab Or e.Key = Key.Home Or e.Key = Key.End Or e.Key = Key.Left Or e.Key = Key.Right Or e.Key = Key.Up Or e.Key = Key.Down Then
             RecalculateSpan()
         Else
             txt_Span_S.Undo()
@@ -169,8 +169,12 @@ Public Class myWin_Edit_ShiftInTime
         ' The TimeSpan constructor normalizes overflowing parts, so 0 days, 25 hours, 0 minutes
         ' and 90 seconds shows as 1.01:01:30. Button1_Click reads this Content back as a TimeSpan,
         ' so it must keep holding the value set here.
-        Dim tSpan As New TimeSpan(CInt(txt_Span_D.Text), CInt(txt_Span_H.Text), CInt(txt_Span_M.Text), CInt(txt_Span_S.Text))
-        lbl_ResultTimeSpan.Content = tSpan
+        Try
+            Dim tSpan As New TimeSpan(CInt(txt_Span_D.Text), CInt(txt_Span_H.Text), CInt(txt_Span_M.Text), CInt(txt_Span_S.Text))
+            lbl_ResultTimeSpan.Content = tSpan
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+        End Try
     End Sub
 
     Private Sub Button2_Click(sender As Object, e As RoutedEventArgs) Handles Button2.Click
