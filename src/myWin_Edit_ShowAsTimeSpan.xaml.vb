@@ -89,9 +89,10 @@ Public Class myWin_Edit_ShowAsTimeSpan
         RecalculateSpan()
     End Sub
     Private Sub txt_Span_S_PreviewKeyUp(ByVal sender As Object, ByVal e As Input.KeyEventArgs) Handles txt_Span_S.PreviewKeyUp
-        ' PreviewKeyUp runs before KeyUp; any key other than a digit undoes the last edit of the
-        ' Seconds box.
-        If (e.Key >= Input.Key.D0 And e.Key <= Input.Key.D9) Or (e.Key >= Input.Key.NumPad0 And e.Key <= Input.Key.NumPad9) Then     'Vstup je v poriadku
+        ' PreviewKeyUp runs before KeyUp; any key other than a digit or an editing or navigation
+        ' key undoes the last edit of the Seconds box.
+        If (e.Key >= Input.Key.D0 And e.Key <= Input.Key.D9) Or (e.Key >= Input.Key.NumPad0 And e.Key <= Input.Key.NumPad9) _
+            Or e.Key = Input.Key.Back Or e.Key = Input.Key.Delete Or e.Key = Input.Key.Tab Or e.Key = Input.Key.Home Or e.Key = Input.Key.End Or (e.Key >= Input.Key.Left And e.Key <= Input.Key.Down) Then     'Vstup je v poriadku
             RecalculateSpan()
         Else                                                                'Je znak, TextBox 'Prazdny, pribudla medzera, zadal sa novy riadok atd...
             txt_Span_S.Undo()
@@ -107,8 +108,7 @@ Public Class myWin_Edit_ShowAsTimeSpan
     End Sub
 
     Public Sub RecalculateSpan()
-        ' A non-numeric field is reported and reset to 0 so the TimeSpan below can always be
-        ' built.
+        ' A non-numeric field is reported and reset to 0 before the TimeSpan below is built.
         If Not IsNumeric(txt_Span_H.Text) Then
             MessageBox.Show("An error in textbox of Hours has occurred.", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
             txt_Span_H.Text = 0
@@ -126,8 +126,12 @@ Public Class myWin_Edit_ShowAsTimeSpan
             txt_Span_D.Text = 0
         End If
         ' TimeSpan normalizes overflowing parts, e.g. 25 hours and 90 seconds give 1.01:01:30.
-        Dim span As New TimeSpan(CInt(txt_Span_D.Text), CInt(txt_Span_H.Text), CInt(txt_Span_M.Text), CInt(txt_Span_S.Text))
-        lbl_ResultTimeSpan.Content = span
+        Try
+            Dim span As New TimeSpan(CInt(txt_Span_D.Text), CInt(txt_Span_H.Text), CInt(txt_Span_M.Text), CInt(txt_Span_S.Text))
+            lbl_ResultTimeSpan.Content = span
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+        End Try
     End Sub
 
     Private Sub Button2_Click(sender As System.Object, e As System.Windows.RoutedEventArgs) Handles Button2.Click
