@@ -52,8 +52,9 @@ Class myWin_Edit_Transform_Hourly_ToHMS
         RecalculateSpan()
     End Sub
     Private Sub txt_Span_S_PreviewKeyUp(sender As Object, e As KeyEventArgs) Handles txt_Span_S.PreviewKeyUp
-        ' Any key other than a digit undoes the last edit in the seconds box.
-        If (e.Key >= Key.D0 And e.Key <= Key.D9) Or (e.Key >= Key.NumPad0 And e.Key <= Key.NumPad9) Then
+        ' Any key other than a digit or an editing or navigation key undoes the last edit in the
+        ' seconds box.
+        If (e.Key >= Key.D0 And e.Key <= Key.D9) Or (e.Key >= Key.NumPad0 And e.Key <= Key.NumPad9) Or e.Key = Key.Back Or e.Key = Key.Delete Or e.Key = Key.Tab Or e.Key = Key.Home Or e.Key = Key.End Or e.Key = Key.Left Or e.Key = Key.Right Or e.Key = Key.Up Or e.Key = Key.Down Then
             RecalculateSpan()
         Else
             txt_Span_S.Undo()
@@ -83,9 +84,13 @@ Class myWin_Edit_Transform_Hourly_ToHMS
 
         ' The arguments are days, hours, minutes and seconds. Values over 59 roll over, so 0 min
         ' and 90 s gives 00:01:30.
-        Dim myTimeSpan As New TimeSpan(0, 0, CInt(txt_Span_M.Text), CInt(txt_Span_S.Text))
+        Try
+            Dim myTimeSpan As New TimeSpan(0, 0, CInt(txt_Span_M.Text), CInt(txt_Span_S.Text))
 
-        lbl_ResultTimeSpan.Content = myTimeSpan
+            lbl_ResultTimeSpan.Content = myTimeSpan
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+        End Try
 
     End Sub
 
@@ -103,9 +108,8 @@ Class myWin_Edit_Transform_Hourly_ToHMS
             MessageBox.Show("Select the transformation type.", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
             Exit Sub
         End If
-        ' And binds tighter than Or, so a non-numeric user value blocks every fill method, not
-        ' just User defined.
-        If cmb_ResultType.SelectedIndex = 3 And txt_UserDefined.Text = "" Or Not IsNumeric(txt_UserDefined.Text) Then
+        ' The user value is checked only when User defined is selected.
+        If cmb_ResultType.SelectedIndex = 3 And (txt_UserDefined.Text = "" Or Not IsNumeric(txt_UserDefined.Text)) Then
             MessageBox.Show("Write the user defined value.", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
             Exit Sub
         End If
