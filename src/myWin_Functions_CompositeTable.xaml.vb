@@ -155,6 +155,11 @@ Public Class myWin_Functions_CompositeTable
             ' The grid step starts as the first interval of the first selected series, so that
             ' series needs at least two rows; the loop below then lowers it to the smallest gap
             ' between consecutive rows of any selected series.
+            If SelectedDocuments(0).Document.Rows.Count < 2 Then
+                System.Windows.MessageBox.Show("The first selected series must contain at least two rows.", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                Me.Cursor = Cursors.Arrow
+                Exit Sub
+            End If
             Dim SampleInterval As TimeSpan = SelectedDocuments(0).Document.Rows(1).Item(0) - SelectedDocuments(0).Document.Rows(0).Item(0)
 
             'Find minimal sample interval
@@ -168,6 +173,12 @@ Public Class myWin_Functions_CompositeTable
                     End If
                 Next
             Next
+
+            If SampleInterval <= TimeSpan.Zero Then
+                System.Windows.MessageBox.Show("Selected series must have rows in ascending time order without repeated times.", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                Me.Cursor = Cursors.Arrow
+                Exit Sub
+            End If
 
             Dim GeneratedDate As DateTime
             GeneratedDate = GeneratedDateStart
