@@ -105,7 +105,7 @@ Partial Public Class myWin_Functions_ProfileInTime
         Dim myDoc As New List(Of MyDataClass.MyDocumentClass)
         ' myDoc is filled in SeriesList order with one entry per matched series. Every case below
         ' pairs myDoc(i) with SeriesList(i) by index. The first open series with that name wins,
-        ' and a name with no match adds nothing.
+        ' and a name with no match stops the run with a message.
         For i = 0 To Me.SeriesList.Count - 1
             For j = 0 To My.Application.MyDocuments.Count - 1
                 If My.Application.MyDocuments(j).DocumentName = Me.SeriesList(i).Document And My.Application.MyDocuments(j).IsSeries Then
@@ -113,6 +113,11 @@ Partial Public Class myWin_Functions_ProfileInTime
                     Exit For
                 End If
             Next
+            If myDoc.Count <= i Then
+                MessageBox.Show("Document " & Me.SeriesList(i).Document & " is no longer open.", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                Me.Cursor = Input.Cursors.Arrow
+                Return
+            End If
         Next
 
         ' When no name matched, no table is built and only the cursor is reset.
@@ -145,7 +150,7 @@ Partial Public Class myWin_Functions_ProfileInTime
                     For i = 0 To myDoc.Count - 1
                         Dim Min As Decimal = 0
                         For j = 0 To myDoc(i).Document.Rows.Count - 1
-                            If Min = 0 Then
+                            If j = 0 Then
                                 Min = CDec(myDoc(i).Document.Rows(j).Item(1))
                             Else
                                 If Min > myDoc(i).Document.Rows(j).Item(1) Then Min = CDec(myDoc(i).Document.Rows(j).Item(1))
@@ -185,7 +190,7 @@ Partial Public Class myWin_Functions_ProfileInTime
                     For i = 0 To myDoc.Count - 1
                         Dim Max As Decimal = 0
                         For j = 0 To myDoc(i).Document.Rows.Count - 1
-                            If Max = 0 Then
+                            If j = 0 Then
                                 Max = CDec(myDoc(i).Document.Rows(j).Item(1))
                             Else
                                 If Max < myDoc(i).Document.Rows(j).Item(1) Then Max = CDec(myDoc(i).Document.Rows(j).Item(1))
@@ -218,12 +223,12 @@ Partial Public Class myWin_Functions_ProfileInTime
                         For j = 0 To myDoc(i).Document.Rows.Count - 1
                             Sum += CDec(myDoc(i).Document.Rows(j).Item(1))
                             Count += 1
-                            If Min = 0 Then
+                            If j = 0 Then
                                 Min = CDec(myDoc(i).Document.Rows(j).Item(1))
                             Else
                                 If Min > myDoc(i).Document.Rows(j).Item(1) Then Min = CDec(myDoc(i).Document.Rows(j).Item(1))
                             End If
-                            If Max = 0 Then
+                            If j = 0 Then
                                 Max = CDec(myDoc(i).Document.Rows(j).Item(1))
                             Else
                                 If Max < myDoc(i).Document.Rows(j).Item(1) Then Max = CDec(myDoc(i).Document.Rows(j).Item(1))
@@ -623,7 +628,7 @@ Partial Public Class myWin_Functions_ProfileInTime
 
         End If
 
-        ' Also reached when no selected name matched an open series.
+        ' Also reached when no output row was built.
         Me.Cursor = Input.Cursors.Arrow
 
 
