@@ -21,9 +21,9 @@ Public Class myWin_Properties_Gaps_UserDefined
         ' sets it. Until a key or wheel event fires it stays empty, and an empty value converts to
         ' a zero span.
         Dim TimeSpan As TimeSpan = lbl_ResultTimeSpan.Content
-        ' Comparing against Nothing means comparing against a zero TimeSpan, so a span of zero is
-        ' rejected the same way as one that was never entered.
-        If TimeSpan <> Nothing Then
+        ' Comparing against Nothing means comparing against a zero TimeSpan, so a span of zero or
+        ' less is rejected the same way as one that was never entered.
+        If TimeSpan > Nothing Then
 
             ' IDs are gathered before any result document is added. The loop below therefore
             ' covers only the documents that were selected when OK was pressed.
@@ -343,10 +343,10 @@ Public Class myWin_Properties_Gaps_UserDefined
     End Sub
 
     Private Sub txt_Span_S_PreviewKeyUp(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles txt_Span_S.PreviewKeyUp
-        ' Any key other than a top-row or numpad digit reverts the last edit, so typed non-digits
-        ' do not stay in the seconds box. The other boxes rely only on the IsNumeric checks in
-        ' RecalculateSpan.
-        If (e.Key >= Key.D0 And e.Key <= Key.D9) Or (e.Key >= Key.NumPad0 And e.Key <= Key.NumPad9) Then
+        ' Any key other than a top-row or numpad digit, Backspace, Delete, Tab or a navigation key
+        ' reverts the last edit, so typed non-digits do not stay in the seconds box. The other
+        ' boxes rely only on the IsNumeric checks in RecalculateSpan.
+        If (e.Key >= Key.D0 And e.Key <= Key.D9) Or (e.Key >= Key.NumPad0 And e.Key <= Key.NumPad9) Or e.Key = Key.Back Or e.Key = Key.Delete Or e.Key = Key.Tab Or e.Key = Key.Home Or e.Key = Key.End Or e.Key = Key.Left Or e.Key = Key.Right Or e.Key = Key.Up Or e.Key = Key.Down Then
             RecalculateSpan()
         Else
             txt_Span_S.Undo()
@@ -388,8 +388,12 @@ Public Class myWin_Properties_Gaps_UserDefined
         ' The strings are converted to Integer for the TimeSpan constructor, which combines the
         ' parts into one total. Values past their usual range carry over: for example, 90 minutes
         ' becomes 1:30:00.
-        Dim TimeSpan As New TimeSpan(txt_Span_D.Text, txt_Span_H.Text, txt_Span_M.Text, txt_Span_S.Text)
-        lbl_ResultTimeSpan.Content = TimeSpan
+        Try
+            Dim TimeSpan As New TimeSpan(txt_Span_D.Text, txt_Span_H.Text, txt_Span_M.Text, txt_Span_S.Text)
+            lbl_ResultTimeSpan.Content = TimeSpan
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+        End Try
 
     End Sub
 
