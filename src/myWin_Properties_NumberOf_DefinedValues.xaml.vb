@@ -148,9 +148,9 @@ Public Class myWin_Properties_NumberOf_DefinedValues
                     Dim DLNewRow As DataRow = DocumentsList.NewRow
                     DLNewRow(0) = selDoc.DocumentName
                     DLNewRow(1) = PocitadloNODV
-                    DocumentsList.Rows.Add(DLNewRow)
+                    If PocitadloNODV > 0 Then DocumentsList.Rows.Add(DLNewRow)
 
-                    If DocumentsList.Rows.Count() = 0 Then
+                    If PocitadloNODV = 0 Then
                         MessageBox.Show("(Properties.NumberOf.DefinedValues) Selected document (" & selDoc.DocumentName & ") does not contain defined values.", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
                         oMainWindow.Log_Reload("Error", "(Properties.NumberOf.DefinedValues) Selected document (" & selDoc.DocumentName & ") does not contain defined values.")
                     End If
