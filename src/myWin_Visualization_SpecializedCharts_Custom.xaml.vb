@@ -310,9 +310,9 @@ Public Class myWin_Visualization_SpecializedCharts_Custom
                                     ' Gaps are only taken between neighbouring rows of one table,
                                     ' never across two series. The smallest gap found in any
                                     ' series wins.
-                                    If ii > 0 Then
+                                    If ii > 0 AndAlso table.Rows(ii)(0) - table.Rows(ii - 1)(0) <> TimeSpan.Zero Then
                                         ' A zero TimeSpan counts as unset. A duplicate timestamp
-                                        ' gives zero, and the next gap then replaces it.
+                                        ' gives zero and is skipped.
                                         If minTimeStep = Nothing Then
                                             minTimeStep = table.Rows(ii)(0) - table.Rows(ii - 1)(0)
                                         Else
@@ -334,9 +334,8 @@ Public Class myWin_Visualization_SpecializedCharts_Custom
                         dynamicChart.mySlider.LargeChange = (minDate - maxDate).TotalDays / 20
                         dynamicChart.mySlider.Minimum = 0
                         ' The slider counts steps. For example, 30 days from earliest to latest
-                        ' with a 1-day step gives 0..30. A zero step makes this division
-                        ' non-finite.
-                        dynamicChart.mySlider.Maximum = (minDate - maxDate).TotalDays / minTimeStep.TotalDays
+                        ' with a 1-day step gives 0..30. A zero step gives a maximum of 0.
+                        dynamicChart.mySlider.Maximum = If(minTimeStep.TotalDays <> 0, (minDate - maxDate).TotalDays / minTimeStep.TotalDays, 0)
                         dynamicChart.mySlider.SelectionStart = dynamicChart.mySlider.Minimum
                         dynamicChart.mySlider.SelectionEnd = dynamicChart.mySlider.Maximum
                         dynamicChart.SelectionRange = (minDate - maxDate).TotalDays
