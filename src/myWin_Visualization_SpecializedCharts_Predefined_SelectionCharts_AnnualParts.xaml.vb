@@ -146,7 +146,9 @@ Public Class myWin_Visualization_SpecializedCharts_Predefined_SelectionCharts_An
             ' The chart starts empty, so chart series index i matches SeriesList index i.
             For i = 0 To Me.SeriesList.Count - 1
                 'Add Serie
-                .Series.Add(Me.SeriesList(i).Document & " " & Me.SeriesList(i).Year)
+                Dim mySeriesName As String = Me.SeriesList(i).Document & " " & Me.SeriesList(i).Year
+                If .Series.IndexOf(mySeriesName) >= 0 Then mySeriesName &= " (" & (i + 1) & ")"
+                .Series.Add(mySeriesName)
                 .Series.Item(i).ChartType = SeriesChartType.FastLine
                 .Series.Item(i).ToolTip = "Series:     #SERIESNAME\nX:            #VALX\nY:            #VAL"
                 .Series.Item(i).Legend = "Main Legend"
