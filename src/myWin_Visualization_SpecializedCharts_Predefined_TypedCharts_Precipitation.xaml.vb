@@ -60,11 +60,11 @@ Public Class myWin_Visualization_SpecializedCharts_Predefined_TypedCharts_Precip
                 Dim DocumentsIndexes As New List(Of Integer)
                 For j As Integer = 0 To chlb_Documents.CheckedItems.Count - 1
                     For i As Integer = 0 To My.Application.MyDocuments.Count - 1
-                        ' Documents are matched by name only, so if two series share a name, both
-                        ' ticks resolve to the first match because of the Exit For. Unticked names
-                        ' are never looked up, and the resulting index order follows the ticked
-                        ' order.
-                        If My.Application.MyDocuments(i).IsSeries And My.Application.MyDocuments(i).DocumentName = chlb_Documents.CheckedItems(j) Then
+                        ' Documents are matched by name, and an index already taken is skipped, so
+                        ' if two series share a name, each tick resolves to a different match.
+                        ' Unticked names are never looked up, and the resulting index order follows
+                        ' the ticked order.
+                        If My.Application.MyDocuments(i).IsSeries And My.Application.MyDocuments(i).DocumentName = chlb_Documents.CheckedItems(j) And Not DocumentsIndexes.Contains(i) Then
                             DocumentsIndexes.Add(i)
                             Exit For
                         End If
@@ -101,7 +101,7 @@ Public Class myWin_Visualization_SpecializedCharts_Predefined_TypedCharts_Precip
                         ' precipitation plot. Each layout sets this on every area it creates.
                         .ChartAreas(0).AxisY.IsReversed = True
                         For i As Integer = 0 To DocumentsIndexes.Count - 1
-                            .Series.Add(My.Application.MyDocuments(DocumentsIndexes.Item(i)).DocumentName)
+                            .Series.Add(UniqueSeriesName(.Series, My.Application.MyDocuments(DocumentsIndexes.Item(i)).DocumentName))
                             ' Series(i) assumes the i-th Add lands at position i, which needs the
                             ' chart to hold no series before this loop.
                             .Series(i).ChartType = SeriesChartType.Column
@@ -142,7 +142,7 @@ Public Class myWin_Visualization_SpecializedCharts_Predefined_TypedCharts_Precip
                 Dim DocumentsIndexes As New List(Of Integer)
                 For j As Integer = 0 To chlb_Documents.CheckedItems.Count - 1
                     For i As Integer = 0 To My.Application.MyDocuments.Count - 1
-                        If My.Application.MyDocuments(i).IsSeries And My.Application.MyDocuments(i).DocumentName = chlb_Documents.CheckedItems(j) Then
+                        If My.Application.MyDocuments(i).IsSeries And My.Application.MyDocuments(i).DocumentName = chlb_Documents.CheckedItems(j) And Not DocumentsIndexes.Contains(i) Then
                             DocumentsIndexes.Add(i)
                             Exit For
                         End If
@@ -174,7 +174,7 @@ Public Class myWin_Visualization_SpecializedCharts_Predefined_TypedCharts_Precip
                             .ChartAreas(i).AxisY.ScaleView.Zoomable = True
                             .ChartAreas(i).AxisY.ScrollBar.ButtonColor = Drawing.Color.Lavender
                             .ChartAreas(i).AxisY.IsReversed = True
-                            .Series.Add(My.Application.MyDocuments(DocumentsIndexes.Item(i)).DocumentName)
+                            .Series.Add(UniqueSeriesName(.Series, My.Application.MyDocuments(DocumentsIndexes.Item(i)).DocumentName))
                             .Series(i).ChartType = SeriesChartType.Column
                             .Series(i).ToolTip = "Series:     #SERIESNAME\nX:            #VALX\nY:            #VAL"
                             .Series(i).Legend = "Main Legend"
@@ -206,7 +206,7 @@ Public Class myWin_Visualization_SpecializedCharts_Predefined_TypedCharts_Precip
                 Dim DocumentsIndexes As New List(Of Integer)
                 For j As Integer = 0 To chlb_Documents.CheckedItems.Count - 1
                     For i As Integer = 0 To My.Application.MyDocuments.Count - 1
-                        If My.Application.MyDocuments(i).IsSeries And My.Application.MyDocuments(i).DocumentName = chlb_Documents.CheckedItems(j) Then
+                        If My.Application.MyDocuments(i).IsSeries And My.Application.MyDocuments(i).DocumentName = chlb_Documents.CheckedItems(j) And Not DocumentsIndexes.Contains(i) Then
                             DocumentsIndexes.Add(i)
                             Exit For
                         End If
@@ -271,6 +271,16 @@ Public Class myWin_Visualization_SpecializedCharts_Predefined_TypedCharts_Precip
         ' nothing was built because no names matched.
         If My.Application.FormAutoClose Then Me.Close()
     End Sub
+
+    Private Function UniqueSeriesName(ByVal series As SeriesCollection, ByVal name As String) As String
+        Dim candidate As String = name
+        Dim n As Integer = 2
+        While series.FindByName(candidate) IsNot Nothing
+            candidate = name & " (" & n.ToString & ")"
+            n += 1
+        End While
+        Return candidate
+    End Function
 
 
 End Class
