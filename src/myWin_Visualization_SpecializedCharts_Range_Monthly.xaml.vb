@@ -165,7 +165,7 @@ Public Class myWin_Visualization_SpecializedCharts_Range_Monthly
 
                         ' Column 0 must hold a date and column 1 a number, and rows are expected
                         ' in date order. A group is a run of consecutive rows sharing the month
-                        ' number of the run's first row. The For limit is evaluated once, and the
+                        ' and year of the run's first row. The For limit is evaluated once, and the
                         ' inner loop moves j forward so each run is read once. Example: 5 Mar 2021
                         ' = 5, 20 Mar = 9, 2 Apr = 4 gives "3/2021" with Min 5 and Max 9, then
                         ' "4/2021" with Min 4 and Max 4.
@@ -188,7 +188,7 @@ Public Class myWin_Visualization_SpecializedCharts_Range_Monthly
                                 myMonth1 = CType(tmpMyDocument.Document.Rows(z)(0), Date)
 
                                 ' Do I have the same month?
-                                If myMonth.Month = myMonth1.Month Then
+                                If myMonth.Month = myMonth1.Month AndAlso myMonth.Year = myMonth1.Year Then
 
                                     ' On the last row, j is set to z so the outer Next ends the
                                     ' loop. Without this, j would stay at the run's start and the
@@ -216,7 +216,7 @@ Public Class myWin_Visualization_SpecializedCharts_Range_Monthly
 
                                     End If
 
-                                ElseIf myMonth1.Month <> myMonth.Month Then
+                                ElseIf myMonth1.Month <> myMonth.Month OrElse myMonth1.Year <> myMonth.Year Then
 
                                     ' Do not change current date
 
@@ -488,7 +488,7 @@ Public Class myWin_Visualization_SpecializedCharts_Range_Monthly
                         myMonth1 = CType(tmpDoc.Rows(z)(0), Date)
 
                         ' Do I have the same month?
-                        If myMonth.Month = myMonth1.Month Then
+                        If myMonth.Month = myMonth1.Month AndAlso myMonth.Year = myMonth1.Year Then
 
                             ' Setting j to z on the last row lets the outer Next end the loop
                             ' instead of re-reading the final run.
@@ -514,7 +514,7 @@ Public Class myWin_Visualization_SpecializedCharts_Range_Monthly
 
                             End If
 
-                        ElseIf myMonth1.Month <> myMonth.Month Then
+                        ElseIf myMonth1.Month <> myMonth.Month OrElse myMonth1.Year <> myMonth.Year Then
 
                             ' Do not change current date
 
