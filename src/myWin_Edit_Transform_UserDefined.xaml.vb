@@ -108,7 +108,7 @@ Public Class myWin_Edit_Transform_UserDefined
     End Sub
 
     Private Sub txt_Span_S_PreviewKeyUp(sender As Object, e As Input.KeyEventArgs) Handles txt_Span_S.PreviewKeyUp
-        If (e.Key >= Input.Key.D0 And e.Key <= Input.Key.D9) Or (e.Key >= Input.Key.NumPad0 And e.Key <= Input.Key.NumPad9) Then
+        If (e.Key >= Input.Key.D0 And e.Key <= Input.Key.D9) Or (e.Key >= Input.Key.NumPad0 And e.Key <= Input.Key.NumPad9) Or e.Key = Input.Key.Back Or e.Key = Input.Key.Delete Or e.Key = Input.Key.Tab Or e.Key = Input.Key.Home Or e.Key = Input.Key.End Or e.Key = Input.Key.Left Or e.Key = Input.Key.Right Or e.Key = Input.Key.Up Or e.Key = Input.Key.Down Then
             RecalculateSpan()
         Else
             txt_Span_S.Undo()
@@ -146,8 +146,12 @@ Public Class myWin_Edit_Transform_UserDefined
 
         ' TimeSpan carries overflowing parts into the next unit. For example, 0 d 25 h 0 min 0 s
         ' gives 1.01:00:00.
-        Dim pomTimeSpan As New TimeSpan(CInt(txt_Span_D.Text), CInt(txt_Span_H.Text), CInt(txt_Span_M.Text), CInt(txt_Span_S.Text))
-        lbl_ResultTimeSpan.Content = pomTimeSpan
+        Try
+            Dim pomTimeSpan As New TimeSpan(CInt(txt_Span_D.Text), CInt(txt_Span_H.Text), CInt(txt_Span_M.Text), CInt(txt_Span_S.Text))
+            lbl_ResultTimeSpan.Content = pomTimeSpan
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+        End Try
     End Sub
 
     Private Sub myWin_Edit_Transform_UserDefined_KeyDown(sender As Object, e As Input.KeyEventArgs) Handles Me.KeyDown
