@@ -163,7 +163,7 @@ Public Class myWin_Statistic_Seasonal_Min
 
                                 If dt >= dta And dt <= dtb Then
                                     'dt je v intervale
-                                    If min_value = 0 Then
+                                    If Not value_is_count Then
                                         min_value = List_Of_Files(i).Document.Rows(k).Item(1)
                                         value_is_count = True
                                     Else
@@ -199,7 +199,7 @@ Public Class myWin_Statistic_Seasonal_Min
 
                                 If dt >= dta And dt <= dtb Then
                                     'dt je v intervale
-                                    If max_value = 0 Then
+                                    If Not value_is_count Then
                                         max_value = List_Of_Files(i).Document.Rows(k).Item(1)
                                         value_is_count = True
                                     Else
