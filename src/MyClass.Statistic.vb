@@ -2070,11 +2070,13 @@ Public Module Statistic
                 ' Column 13 of each year row is filled from that row's twelve month cells. A year
                 ' row with no month values gets 0, because rMIN starts and is reset at 0.
                 Dim rMIN As Decimal = 0
+                Dim rFound As Boolean = False
                 For i = 0 To Temp_DT.Rows.Count - 4
                     For m = 0 To 11
                         If Not (IsDBNull(Temp_DT.Rows(i)(m + 1))) Then
-                            If rMIN = Nothing Then
+                            If Not rFound Then
                                 rMIN = CDec(Temp_DT.Rows(i)(m + 1))
+                                rFound = True
                             Else
                                 If rMIN > Temp_DT.Rows(i)(m + 1) Then
                                     rMIN = CDec(Temp_DT.Rows(i)(m + 1))
@@ -2084,6 +2086,7 @@ Public Module Statistic
                     Next
                     Temp_DT.Rows(i)(13) = rMIN
                     rMIN = 0
+                    rFound = False
                 Next
 
                 ' m runs from 0 to 12, so column m + 1 covers the twelve month columns and also
@@ -2102,7 +2105,7 @@ Public Module Statistic
                             ' written to the row labelled Min (Rows.Count - 3). The rMIN2 block
                             ' below does the opposite: it takes higher values and is written to
                             ' the last row, labelled Max.
-                            If rMAX2 = Nothing Then
+                            If rPOC = 0 Then
                                 rMAX2 = CDec(Temp_DT.Rows(i)(m + 1))
                             Else
                                 If rMAX2 > Temp_DT.Rows(i)(m + 1) Then
@@ -2110,7 +2113,7 @@ Public Module Statistic
                                 End If
                             End If
 
-                            If rMIN2 = Nothing Then
+                            If rPOC = 0 Then
                                 rMIN2 = CDec(Temp_DT.Rows(i)(m + 1))
                             Else
                                 If rMIN2 < Temp_DT.Rows(i)(m + 1) Then
@@ -2288,11 +2291,13 @@ Public Module Statistic
                 Next
 
                 Dim rMIN As Decimal = 0
+                Dim rFound As Boolean = False
                 For i = 0 To Temp_DT.Rows.Count - 4
                     For m = 0 To 11
                         If Not (IsDBNull(Temp_DT.Rows(i)(m + 1))) Then
-                            If rMIN = Nothing Then
+                            If Not rFound Then
                                 rMIN = CDec(Temp_DT.Rows(i)(m + 1))
+                                rFound = True
                             Else
                                 If rMIN < Temp_DT.Rows(i)(m + 1) Then
                                     rMIN = CDec(Temp_DT.Rows(i)(m + 1))
@@ -2302,6 +2307,7 @@ Public Module Statistic
                     Next
                     Temp_DT.Rows(i)(13) = rMIN
                     rMIN = 0
+                    rFound = False
                 Next
 
                 For m = 0 To 12
@@ -2314,7 +2320,7 @@ Public Module Statistic
                             ' rMAX2 takes lower values and goes to the row labelled Min. rMIN2
                             ' takes higher values and goes to the row labelled Max, the same
                             ' pattern as the minimum report.
-                            If rMAX2 = Nothing Then
+                            If rPOC = 0 Then
                                 rMAX2 = CDec(Temp_DT.Rows(i)(m + 1))
                             Else
                                 If rMAX2 > Temp_DT.Rows(i)(m + 1) Then
@@ -2322,7 +2328,7 @@ Public Module Statistic
                                 End If
                             End If
 
-                            If rMIN2 = Nothing Then
+                            If rPOC = 0 Then
                                 rMIN2 = CDec(Temp_DT.Rows(i)(m + 1))
                             Else
                                 If rMIN2 < Temp_DT.Rows(i)(m + 1) Then
@@ -2515,7 +2521,7 @@ Public Module Statistic
                             ' rMAX2 takes lower values and goes to the row labelled Min. rMIN2
                             ' takes higher values and goes to the row labelled Max, the same
                             ' pattern as the minimum report.
-                            If rMAX2 = Nothing Then
+                            If rPOC = 0 Then
                                 rMAX2 = CDec(Temp_DT.Rows(i)(m + 1))
                             Else
                                 If rMAX2 > Temp_DT.Rows(i)(m + 1) Then
@@ -2523,7 +2529,7 @@ Public Module Statistic
                                 End If
                             End If
 
-                            If rMIN2 = Nothing Then
+                            If rPOC = 0 Then
                                 rMIN2 = CDec(Temp_DT.Rows(i)(m + 1))
                             Else
                                 If rMIN2 < Temp_DT.Rows(i)(m + 1) Then
@@ -2707,7 +2713,7 @@ Public Module Statistic
                             ' rMAX2 takes lower values and goes to the row labelled Min. rMIN2
                             ' takes higher values and goes to the row labelled Max, the same
                             ' pattern as the minimum report.
-                            If rMAX2 = Nothing Then
+                            If rPOC = 0 Then
                                 rMAX2 = CDec(Temp_DT.Rows(i)(m + 1))
                             Else
                                 If rMAX2 > Temp_DT.Rows(i)(m + 1) Then
@@ -2715,7 +2721,7 @@ Public Module Statistic
                                 End If
                             End If
 
-                            If rMIN2 = Nothing Then
+                            If rPOC = 0 Then
                                 rMIN2 = CDec(Temp_DT.Rows(i)(m + 1))
                             Else
                                 If rMIN2 < Temp_DT.Rows(i)(m + 1) Then
@@ -2898,7 +2904,7 @@ Public Module Statistic
                             ' rMAX2 takes lower values and goes to the row labelled Min. rMIN2
                             ' takes higher values and goes to the row labelled Max, the same
                             ' pattern as the minimum report.
-                            If rMAX2 = Nothing Then
+                            If rPOC = 0 Then
                                 rMAX2 = CDec(Temp_DT.Rows(i)(m + 1))
                             Else
                                 If rMAX2 > Temp_DT.Rows(i)(m + 1) Then
@@ -2906,7 +2912,7 @@ Public Module Statistic
                                 End If
                             End If
 
-                            If rMIN2 = Nothing Then
+                            If rPOC = 0 Then
                                 rMIN2 = CDec(Temp_DT.Rows(i)(m + 1))
                             Else
                                 If rMIN2 < Temp_DT.Rows(i)(m + 1) Then
