@@ -468,7 +468,7 @@ Partial Module Edit
 
     ''' <summary>
     ''' Builds, for each selected series, a copy holding only the interior points allowed by the
-    ''' neighbour rule below. The second column of the new table is named "Length".
+    ''' neighbour rule below.
     ''' </summary>
     Public Function Edit_Delete_ByCourse_Increasing(ByVal SelectedDocuments As List(Of Integer)) As List(Of Integer)
         Dim ListOfUpdatedDocuments As New List(Of Integer)
@@ -488,7 +488,7 @@ Partial Module Edit
             DataColumnDate.DataType = DocumentDateType
             MyNewDocument.Columns.Add(DataColumnDate)
             Dim DataColumnValue As DataColumn = _
-               New DataColumn("Length")
+               New DataColumn("Value")
             DataColumnValue.DataType = DocumentValueType
             MyNewDocument.Columns.Add(DataColumnValue)
 

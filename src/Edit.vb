@@ -275,7 +275,7 @@ Partial Module Edit
             DocumentColumns(0).DataType = System.Type.GetType("System.DateTime")
             SelectDocument.Columns.Add(DocumentColumns(0))
 
-            DocumentColumns(1) = New DataColumn("Length")
+            DocumentColumns(1) = New DataColumn("Value")
             DocumentColumns(1).DataType = System.Type.GetType("System.Decimal")
             SelectDocument.Columns.Add(DocumentColumns(1))
 
@@ -485,7 +485,7 @@ Partial Module Edit
             DocumentColumns(0).DataType = System.Type.GetType("System.DateTime")
             SelectDocument.Columns.Add(DocumentColumns(0))
 
-            DocumentColumns(1) = New DataColumn("Length")
+            DocumentColumns(1) = New DataColumn("Value")
             DocumentColumns(1).DataType = System.Type.GetType("System.Decimal")
             SelectDocument.Columns.Add(DocumentColumns(1))
 
