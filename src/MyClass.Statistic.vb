@@ -2093,31 +2093,31 @@ Public Module Statistic
                 ' the Annual column 13. The Min, Avg and Max summary rows are therefore filled for
                 ' the Annual column too, from the per-year values written just above.
                 For m = 0 To 12
-                    Dim rMIN2 As Decimal
                     Dim rMAX2 As Decimal
+                    Dim rMIN2 As Decimal
                     Dim rAVG As Decimal
                     Dim rPOC As Decimal
                     ' Only the year rows 0 to Rows.Count - 4 feed the summary. The three label
                     ' rows are left out, so a summary never includes itself.
                     For i = 0 To Temp_DT.Rows.Count - 4
                         If Not (IsDBNull(Temp_DT.Rows(i)(m + 1))) Then
-                            ' The comparison replaces rMAX2 with any lower value, and rMAX2 is
-                            ' written to the row labelled Min (Rows.Count - 3). The rMIN2 block
+                            ' The comparison replaces rMIN2 with any lower value, and rMIN2 is
+                            ' written to the row labelled Min (Rows.Count - 3). The rMAX2 block
                             ' below does the opposite: it takes higher values and is written to
                             ' the last row, labelled Max.
                             If rPOC = 0 Then
-                                rMAX2 = CDec(Temp_DT.Rows(i)(m + 1))
+                                rMIN2 = CDec(Temp_DT.Rows(i)(m + 1))
                             Else
-                                If rMAX2 > Temp_DT.Rows(i)(m + 1) Then
-                                    rMAX2 = CDec(Temp_DT.Rows(i)(m + 1))
+                                If rMIN2 > Temp_DT.Rows(i)(m + 1) Then
+                                    rMIN2 = CDec(Temp_DT.Rows(i)(m + 1))
                                 End If
                             End If
 
                             If rPOC = 0 Then
-                                rMIN2 = CDec(Temp_DT.Rows(i)(m + 1))
+                                rMAX2 = CDec(Temp_DT.Rows(i)(m + 1))
                             Else
-                                If rMIN2 < Temp_DT.Rows(i)(m + 1) Then
-                                    rMIN2 = CDec(Temp_DT.Rows(i)(m + 1))
+                                If rMAX2 < Temp_DT.Rows(i)(m + 1) Then
+                                    rMAX2 = CDec(Temp_DT.Rows(i)(m + 1))
                                 End If
                             End If
 
@@ -2125,19 +2125,19 @@ Public Module Statistic
                             rPOC = rPOC + 1
                         End If
                     Next
-                    Temp_DT.Rows(Temp_DT.Rows.Count - 3)(m + 1) = rMAX2
+                    Temp_DT.Rows(Temp_DT.Rows.Count - 3)(m + 1) = rMIN2
                     ' A column with no values at all leaves its Avg cell DBNull, while its Min and
                     ' Max cells receive the reset value 0.
                     If Not (rPOC = 0) Then
                         Temp_DT.Rows(Temp_DT.Rows.Count - 2)(m + 1) = rAVG / rPOC
                     End If
-                    Temp_DT.Rows(Temp_DT.Rows.Count - 1)(m + 1) = rMIN2
+                    Temp_DT.Rows(Temp_DT.Rows.Count - 1)(m + 1) = rMAX2
                     ' A Dim without an initializer inside a loop body keeps its value from the
                     ' previous pass in VB. These four resets are what make each column start
                     ' empty; without them column m + 1 would inherit column m's extremes, total
                     ' and count.
-                    rMAX2 = Nothing
                     rMIN2 = Nothing
+                    rMAX2 = Nothing
                     rAVG = Nothing
                     rPOC = Nothing
                 Next
@@ -2290,49 +2290,49 @@ Public Module Statistic
                     Next
                 Next
 
-                Dim rMIN As Decimal = 0
+                Dim rMAX As Decimal = 0
                 Dim rFound As Boolean = False
                 For i = 0 To Temp_DT.Rows.Count - 4
                     For m = 0 To 11
                         If Not (IsDBNull(Temp_DT.Rows(i)(m + 1))) Then
                             If Not rFound Then
-                                rMIN = CDec(Temp_DT.Rows(i)(m + 1))
+                                rMAX = CDec(Temp_DT.Rows(i)(m + 1))
                                 rFound = True
                             Else
-                                If rMIN < Temp_DT.Rows(i)(m + 1) Then
-                                    rMIN = CDec(Temp_DT.Rows(i)(m + 1))
+                                If rMAX < Temp_DT.Rows(i)(m + 1) Then
+                                    rMAX = CDec(Temp_DT.Rows(i)(m + 1))
                                 End If
                             End If
                         End If
                     Next
-                    Temp_DT.Rows(i)(13) = rMIN
-                    rMIN = 0
+                    Temp_DT.Rows(i)(13) = rMAX
+                    rMAX = 0
                     rFound = False
                 Next
 
                 For m = 0 To 12
-                    Dim rMIN2 As Decimal
                     Dim rMAX2 As Decimal
+                    Dim rMIN2 As Decimal
                     Dim rAVG As Decimal
                     Dim rPOC As Decimal
                     For i = 0 To Temp_DT.Rows.Count - 4
                         If Not (IsDBNull(Temp_DT.Rows(i)(m + 1))) Then
-                            ' rMAX2 takes lower values and goes to the row labelled Min. rMIN2
+                            ' rMIN2 takes lower values and goes to the row labelled Min. rMAX2
                             ' takes higher values and goes to the row labelled Max, the same
                             ' pattern as the minimum report.
                             If rPOC = 0 Then
-                                rMAX2 = CDec(Temp_DT.Rows(i)(m + 1))
+                                rMIN2 = CDec(Temp_DT.Rows(i)(m + 1))
                             Else
-                                If rMAX2 > Temp_DT.Rows(i)(m + 1) Then
-                                    rMAX2 = CDec(Temp_DT.Rows(i)(m + 1))
+                                If rMIN2 > Temp_DT.Rows(i)(m + 1) Then
+                                    rMIN2 = CDec(Temp_DT.Rows(i)(m + 1))
                                 End If
                             End If
 
                             If rPOC = 0 Then
-                                rMIN2 = CDec(Temp_DT.Rows(i)(m + 1))
+                                rMAX2 = CDec(Temp_DT.Rows(i)(m + 1))
                             Else
-                                If rMIN2 < Temp_DT.Rows(i)(m + 1) Then
-                                    rMIN2 = CDec(Temp_DT.Rows(i)(m + 1))
+                                If rMAX2 < Temp_DT.Rows(i)(m + 1) Then
+                                    rMAX2 = CDec(Temp_DT.Rows(i)(m + 1))
                                 End If
                             End If
 
@@ -2340,15 +2340,15 @@ Public Module Statistic
                             rPOC = rPOC + 1
                         End If
                     Next
-                    Temp_DT.Rows(Temp_DT.Rows.Count - 3)(m + 1) = rMAX2
+                    Temp_DT.Rows(Temp_DT.Rows.Count - 3)(m + 1) = rMIN2
                     If Not (rPOC = 0) Then
                         Temp_DT.Rows(Temp_DT.Rows.Count - 2)(m + 1) = rAVG / rPOC
                     End If
-                    Temp_DT.Rows(Temp_DT.Rows.Count - 1)(m + 1) = rMIN2
+                    Temp_DT.Rows(Temp_DT.Rows.Count - 1)(m + 1) = rMAX2
                     ' The accumulators keep their values between passes of the m loop, so they
                     ' must be reset here before the next column, as in the minimum report.
-                    rMAX2 = Nothing
                     rMIN2 = Nothing
+                    rMAX2 = Nothing
                     rAVG = Nothing
                     rPOC = Nothing
                 Next
@@ -2495,45 +2495,45 @@ Public Module Statistic
                     Next
                 Next
 
-                Dim rMIN As Decimal = 0
+                Dim rSUM As Decimal = 0
                 Dim rPOC0 As Decimal = 0
                 For i = 0 To Temp_DT.Rows.Count - 4
                     For m = 0 To 11
                         If Not (IsDBNull(Temp_DT.Rows(i)(m + 1))) Then
-                            rMIN = rMIN + CDbl(cPomoc(i, m))
+                            rSUM = rSUM + CDbl(cPomoc(i, m))
                             rPOC0 = rPOC0 + CDbl(cPoc(i, m))
                         End If
                     Next
                     If Not (rPOC0 = 0) Then
-                        Temp_DT.Rows(i)(13) = rMIN / rPOC0
+                        Temp_DT.Rows(i)(13) = rSUM / rPOC0
                     End If
-                    rMIN = Nothing
+                    rSUM = Nothing
                     rPOC0 = Nothing
                 Next
 
                 For m = 0 To 12
-                    Dim rMIN2 As Decimal
                     Dim rMAX2 As Decimal
+                    Dim rMIN2 As Decimal
                     Dim rAVG As Decimal
                     Dim rPOC As Decimal
                     For i = 0 To Temp_DT.Rows.Count - 4
                         If Not (IsDBNull(Temp_DT.Rows(i)(m + 1))) Then
-                            ' rMAX2 takes lower values and goes to the row labelled Min. rMIN2
+                            ' rMIN2 takes lower values and goes to the row labelled Min. rMAX2
                             ' takes higher values and goes to the row labelled Max, the same
                             ' pattern as the minimum report.
                             If rPOC = 0 Then
-                                rMAX2 = CDec(Temp_DT.Rows(i)(m + 1))
+                                rMIN2 = CDec(Temp_DT.Rows(i)(m + 1))
                             Else
-                                If rMAX2 > Temp_DT.Rows(i)(m + 1) Then
-                                    rMAX2 = CDec(Temp_DT.Rows(i)(m + 1))
+                                If rMIN2 > Temp_DT.Rows(i)(m + 1) Then
+                                    rMIN2 = CDec(Temp_DT.Rows(i)(m + 1))
                                 End If
                             End If
 
                             If rPOC = 0 Then
-                                rMIN2 = CDec(Temp_DT.Rows(i)(m + 1))
+                                rMAX2 = CDec(Temp_DT.Rows(i)(m + 1))
                             Else
-                                If rMIN2 < Temp_DT.Rows(i)(m + 1) Then
-                                    rMIN2 = CDec(Temp_DT.Rows(i)(m + 1))
+                                If rMAX2 < Temp_DT.Rows(i)(m + 1) Then
+                                    rMAX2 = CDec(Temp_DT.Rows(i)(m + 1))
                                 End If
                             End If
 
@@ -2541,15 +2541,15 @@ Public Module Statistic
                             rPOC = rPOC + 1
                         End If
                     Next
-                    Temp_DT.Rows(Temp_DT.Rows.Count - 3)(m + 1) = rMAX2
+                    Temp_DT.Rows(Temp_DT.Rows.Count - 3)(m + 1) = rMIN2
                     If Not (rPOC = 0) Then
                         Temp_DT.Rows(Temp_DT.Rows.Count - 2)(m + 1) = rAVG / rPOC
                     End If
-                    Temp_DT.Rows(Temp_DT.Rows.Count - 1)(m + 1) = rMIN2
+                    Temp_DT.Rows(Temp_DT.Rows.Count - 1)(m + 1) = rMAX2
                     ' The accumulators keep their values between passes of the m loop, so they
                     ' must be reset here before the next column, as in the minimum report.
-                    rMAX2 = Nothing
                     rMIN2 = Nothing
+                    rMAX2 = Nothing
                     rAVG = Nothing
                     rPOC = Nothing
                 Next
@@ -2692,40 +2692,40 @@ Public Module Statistic
                     Next
                 Next
 
-                Dim rMIN As Decimal = 0
+                Dim rSUM As Decimal = 0
                 For i = 0 To Temp_DT.Rows.Count - 4
                     For m = 0 To 11
                         If Not (IsDBNull(Temp_DT.Rows(i)(m + 1))) Then
-                            rMIN = rMIN + CDec(Temp_DT.Rows(i)(m + 1))
+                            rSUM = rSUM + CDec(Temp_DT.Rows(i)(m + 1))
                         End If
                     Next
-                    Temp_DT.Rows(i)(13) = rMIN
-                    rMIN = 0
+                    Temp_DT.Rows(i)(13) = rSUM
+                    rSUM = 0
                 Next
 
                 For m = 0 To 12
-                    Dim rMIN2 As Decimal
                     Dim rMAX2 As Decimal
+                    Dim rMIN2 As Decimal
                     Dim rAVG As Decimal
                     Dim rPOC As Decimal
                     For i = 0 To Temp_DT.Rows.Count - 4
                         If Not (IsDBNull(Temp_DT.Rows(i)(m + 1))) Then
-                            ' rMAX2 takes lower values and goes to the row labelled Min. rMIN2
+                            ' rMIN2 takes lower values and goes to the row labelled Min. rMAX2
                             ' takes higher values and goes to the row labelled Max, the same
                             ' pattern as the minimum report.
                             If rPOC = 0 Then
-                                rMAX2 = CDec(Temp_DT.Rows(i)(m + 1))
+                                rMIN2 = CDec(Temp_DT.Rows(i)(m + 1))
                             Else
-                                If rMAX2 > Temp_DT.Rows(i)(m + 1) Then
-                                    rMAX2 = CDec(Temp_DT.Rows(i)(m + 1))
+                                If rMIN2 > Temp_DT.Rows(i)(m + 1) Then
+                                    rMIN2 = CDec(Temp_DT.Rows(i)(m + 1))
                                 End If
                             End If
 
                             If rPOC = 0 Then
-                                rMIN2 = CDec(Temp_DT.Rows(i)(m + 1))
+                                rMAX2 = CDec(Temp_DT.Rows(i)(m + 1))
                             Else
-                                If rMIN2 < Temp_DT.Rows(i)(m + 1) Then
-                                    rMIN2 = CDec(Temp_DT.Rows(i)(m + 1))
+                                If rMAX2 < Temp_DT.Rows(i)(m + 1) Then
+                                    rMAX2 = CDec(Temp_DT.Rows(i)(m + 1))
                                 End If
                             End If
 
@@ -2733,15 +2733,15 @@ Public Module Statistic
                             rPOC = rPOC + 1
                         End If
                     Next
-                    Temp_DT.Rows(Temp_DT.Rows.Count - 3)(m + 1) = rMAX2
+                    Temp_DT.Rows(Temp_DT.Rows.Count - 3)(m + 1) = rMIN2
                     If Not (rPOC = 0) Then
                         Temp_DT.Rows(Temp_DT.Rows.Count - 2)(m + 1) = rAVG / rPOC
                     End If
-                    Temp_DT.Rows(Temp_DT.Rows.Count - 1)(m + 1) = rMIN2
+                    Temp_DT.Rows(Temp_DT.Rows.Count - 1)(m + 1) = rMAX2
                     ' The accumulators keep their values between passes of the m loop, so they
                     ' must be reset here before the next column, as in the minimum report.
-                    rMAX2 = Nothing
                     rMIN2 = Nothing
+                    rMAX2 = Nothing
                     rAVG = Nothing
                     rPOC = Nothing
                 Next
@@ -2883,40 +2883,40 @@ Public Module Statistic
                     Next
                 Next
 
-                Dim rMIN As Decimal = 0
+                Dim rSUM As Decimal = 0
                 For i = 0 To Temp_DT.Rows.Count - 4
                     For m = 0 To 11
                         If Not (IsDBNull(Temp_DT.Rows(i)(m + 1))) Then
-                            rMIN = rMIN + CDec(Temp_DT.Rows(i)(m + 1))
+                            rSUM = rSUM + CDec(Temp_DT.Rows(i)(m + 1))
                         End If
                     Next
-                    Temp_DT.Rows(i)(13) = rMIN
-                    rMIN = 0
+                    Temp_DT.Rows(i)(13) = rSUM
+                    rSUM = 0
                 Next
 
                 For m = 0 To 12
-                    Dim rMIN2 As Decimal
                     Dim rMAX2 As Decimal
+                    Dim rMIN2 As Decimal
                     Dim rAVG As Decimal
                     Dim rPOC As Decimal
                     For i = 0 To Temp_DT.Rows.Count - 4
                         If Not (IsDBNull(Temp_DT.Rows(i)(m + 1))) Then
-                            ' rMAX2 takes lower values and goes to the row labelled Min. rMIN2
+                            ' rMIN2 takes lower values and goes to the row labelled Min. rMAX2
                             ' takes higher values and goes to the row labelled Max, the same
                             ' pattern as the minimum report.
                             If rPOC = 0 Then
-                                rMAX2 = CDec(Temp_DT.Rows(i)(m + 1))
+                                rMIN2 = CDec(Temp_DT.Rows(i)(m + 1))
                             Else
-                                If rMAX2 > Temp_DT.Rows(i)(m + 1) Then
-                                    rMAX2 = CDec(Temp_DT.Rows(i)(m + 1))
+                                If rMIN2 > Temp_DT.Rows(i)(m + 1) Then
+                                    rMIN2 = CDec(Temp_DT.Rows(i)(m + 1))
                                 End If
                             End If
 
                             If rPOC = 0 Then
-                                rMIN2 = CDec(Temp_DT.Rows(i)(m + 1))
+                                rMAX2 = CDec(Temp_DT.Rows(i)(m + 1))
                             Else
-                                If rMIN2 < Temp_DT.Rows(i)(m + 1) Then
-                                    rMIN2 = CDec(Temp_DT.Rows(i)(m + 1))
+                                If rMAX2 < Temp_DT.Rows(i)(m + 1) Then
+                                    rMAX2 = CDec(Temp_DT.Rows(i)(m + 1))
                                 End If
                             End If
 
@@ -2924,15 +2924,15 @@ Public Module Statistic
                             rPOC = rPOC + 1
                         End If
                     Next
-                    Temp_DT.Rows(Temp_DT.Rows.Count - 3)(m + 1) = rMAX2
+                    Temp_DT.Rows(Temp_DT.Rows.Count - 3)(m + 1) = rMIN2
                     If Not (rPOC = 0) Then
                         Temp_DT.Rows(Temp_DT.Rows.Count - 2)(m + 1) = rAVG / rPOC
                     End If
-                    Temp_DT.Rows(Temp_DT.Rows.Count - 1)(m + 1) = rMIN2
+                    Temp_DT.Rows(Temp_DT.Rows.Count - 1)(m + 1) = rMAX2
                     ' The accumulators keep their values between passes of the m loop, so they
                     ' must be reset here before the next column, as in the minimum report.
-                    rMAX2 = Nothing
                     rMIN2 = Nothing
+                    rMAX2 = Nothing
                     rAVG = Nothing
                     rPOC = Nothing
                 Next
