@@ -515,19 +515,18 @@ Partial Module Edit
                     ' series with fewer than three points produces no document.
                     For i As Integer = 1 To ObserverDocument.Document.Rows.Count - 2 Step 1
                         ' Both this point and the next must hold values, because converting an
-                        ' empty value to Decimal throws and nothing here catches it. LastValue
-                        ' holds the following point, i + 1, not the previous one.
+                        ' empty value to Decimal throws and nothing here catches it.
                         Dim CurrentValue As Decimal = ObserverDocument.Document.Rows(i)(1)
-                        Dim LastValue As Decimal = ObserverDocument.Document.Rows(i + 1)(1)
+                        Dim NextValue As Decimal = ObserverDocument.Document.Rows(i + 1)(1)
 
                         ' A point lower than its successor is dropped, and so is a point higher
                         ' than both neighbours; every other interior point is kept. For example,
                         ' values 4, 3, 2, 5, 1 keep only the 3: 2 is below 5, 5 is above both 2
                         ' and 1, and the end points are never examined.
-                        If CurrentValue < LastValue Then Continue For
+                        If CurrentValue < NextValue Then Continue For
                         ' And, not AndAlso, so the previous point is read even when the first test
                         ' fails. Because i starts at 1, i - 1 is always a valid row.
-                        If CurrentValue > LastValue And CurrentValue > ObserverDocument.Document.Rows(i - 1)(1) Then Continue For
+                        If CurrentValue > NextValue And CurrentValue > ObserverDocument.Document.Rows(i - 1)(1) Then Continue For
 
                         NewRow = MyNewDocument.NewRow()
                         NewRow(0) = ObserverDocument.Document.Rows(i)(0)

@@ -85,29 +85,28 @@ Partial Public Class myWin_MassCurve_Double
             Dim name As String = Selected_Docs(0).DocumentName
             Dim source As String = Selected_Docs(0).DocumentSource
             Dim mydate As DateTime = CDate(Selected_Docs(0).Document.Rows(0).Item(0))
-            Dim datum_max As DateTime = mydate
             Dim datum_min As DateTime = mydate
+            Dim datum_max As DateTime = mydate
             ' The X-axis series must have at least two rows to seed the step. The loop below
             ' shrinks it to the smallest gap between consecutive rows across all selected series.
             Dim Interval As TimeSpan = Selected_Docs(0).Document.Rows(1).Item(0) - Selected_Docs(0).Document.Rows(0).Item(0)
             For k = 0 To Selected_Docs.Count - 1
                 mydate = CDate(Selected_Docs(k).Document.Rows(0).Item(0))
-                ' Despite its name, datum_max keeps the earliest first date of all series. The
-                ' grid starts there.
-                If datum_max > mydate Then datum_max = mydate
+                ' datum_min keeps the earliest first date of all series. The grid starts there.
+                If datum_min > mydate Then datum_min = mydate
                 mydate = CDate(Selected_Docs(k).Document.Rows(Selected_Docs(k).Document.Rows.Count - 1).Item(0))
-                ' Despite its name, datum_min keeps the latest last date of all series. The grid
-                ' ends at the last step not past it.
-                If datum_min < mydate Then datum_min = mydate
+                ' datum_max keeps the latest last date of all series. The grid ends at the last
+                ' step not past it.
+                If datum_max < mydate Then datum_max = mydate
                 For c = 1 To Selected_Docs(k).Document.Rows.Count - 1
                     If (Interval > (Selected_Docs(k).Document.Rows(c).Item(0) - Selected_Docs(k).Document.Rows(c - 1).Item(0))) Then Interval = (Selected_Docs(k).Document.Rows(c).Item(0) - Selected_Docs(k).Document.Rows(c - 1).Item(0))
                 Next
             Next
 
-            mydate = datum_max
+            mydate = datum_min
             ' Example: starts at 00:00 and 00:30, ends at 02:00, smallest gap 30 minutes gives
             ' grid rows 00:00, 00:30, …, 02:00.
-            While (mydate <= datum_min)
+            While (mydate <= datum_max)
                 Dim prazdny_riadok As DataRow = myDataTable.NewRow
                 prazdny_riadok.Item(0) = mydate
                 myDataTable.Rows.Add(prazdny_riadok)
