@@ -150,8 +150,9 @@ Public Class myWin_Edit_GetValues
                 Next i
 
             Else
-                System.Windows.MessageBox.Show("(Edit.GetValues) Selected document (" & If(FirstDocument.IsSeries, SecondDocument.DocumentName, FirstDocument.DocumentName) & ") is not time series.", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
-                myMainWindow.Log_Reload("Error", "(Edit.GetValues) Selected document (" & If(FirstDocument.IsSeries, SecondDocument.DocumentName, FirstDocument.DocumentName) & ") is not time series.")
+                Dim NotSeriesName As String = If(FirstDocument.IsSeries, SecondDocument.DocumentName, FirstDocument.DocumentName)
+                System.Windows.MessageBox.Show("(Edit.GetValues) Selected document (" & NotSeriesName & ") is not time series.", "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                myMainWindow.Log_Reload("Error", "(Edit.GetValues) Selected document (" & NotSeriesName & ") is not time series.")
             End If
         End If
 
