@@ -73,8 +73,8 @@ Class MyWin_Visualization_SpecializedCharts_Predefined_RangeCharts_FromMoreSerie
                 Dim WindowMW = CType(System.Windows.Application.Current.MainWindow, MainWindow)
                 For i = 0 To Polozky.Count - 1
                     'Vytvorenie dokumentu
-                    Dim OriginDocumentLower As MyDataClass.MyDocumentClass
-                    Dim OriginDocumentUpper As MyDataClass.MyDocumentClass
+                    Dim OriginDocumentLower As MyDataClass.MyDocumentClass = Nothing
+                    Dim OriginDocumentUpper As MyDataClass.MyDocumentClass = Nothing
                     Dim DocDateTable As New DataTable
                     Dim DocDateTable_DocName As String = "" : Dim DocDateTable_FilePath As String = ""
                     ' Min is copied from the lower document and Max from the upper. Nothing
@@ -220,8 +220,8 @@ Class MyWin_Visualization_SpecializedCharts_Predefined_RangeCharts_FromMoreSerie
                 myChart.ChartAreas(0).AxisY.ScrollBar.ButtonColor = System.Drawing.Color.Lavender
 
                 For i = 0 To Polozky.Count - 1
-                    Dim OriginDocumentLower As MyDataClass.MyDocumentClass
-                    Dim OriginDocumentUpper As MyDataClass.MyDocumentClass
+                    Dim OriginDocumentLower As MyDataClass.MyDocumentClass = Nothing
+                    Dim OriginDocumentUpper As MyDataClass.MyDocumentClass = Nothing
                     'Najdi dokumenty zdroje
                     For j = 0 To My.Application.MyDocuments.Count - 1
                         If My.Application.MyDocuments(j).DocumentName = Polozky(i).Lower Then OriginDocumentLower = My.Application.MyDocuments(j) : Exit For
@@ -232,14 +232,16 @@ Class MyWin_Visualization_SpecializedCharts_Predefined_RangeCharts_FromMoreSerie
                     If IsNothing(OriginDocumentLower) = False And IsNothing(OriginDocumentUpper) = False Then
                         ' The 1-based pair number is appended because series names in a chart must
                         ' be unique. The same lower document can appear in several pairs.
+                        ' Skipped pairs add no series, so this pair's series is the last one.
+                        Dim SeriesIndex As Integer = myChart.Series.Count
                         myChart.Series.Add(Polozky(i).Lower & (i + 1))
-                        myChart.Series.Item(i).LegendText = Polozky(i).Lower & (i + 1)
-                        myChart.Series.Item(i).ChartType = System.Windows.Forms.DataVisualization.Charting.SeriesChartType.Range
-                        myChart.Series.Item(i).ToolTip = "Series:     #SERIESNAME" & "\n" & _
+                        myChart.Series.Item(SeriesIndex).LegendText = Polozky(i).Lower & (i + 1)
+                        myChart.Series.Item(SeriesIndex).ChartType = System.Windows.Forms.DataVisualization.Charting.SeriesChartType.Range
+                        myChart.Series.Item(SeriesIndex).ToolTip = "Series:     #SERIESNAME" & "\n" & _
                                                          "X:            #VALX" & "\n" & _
                                                          "Y:            #VAL"
-                        myChart.Series.Item(i).Legend = "Main Legend"
-                        myChart.Series.Item(i).ChartArea = myChart.ChartAreas(0).Name.ToString
+                        myChart.Series.Item(SeriesIndex).Legend = "Main Legend"
+                        myChart.Series.Item(SeriesIndex).ChartArea = myChart.ChartAreas(0).Name.ToString
 
                         If OriginDocumentLower.IsSeries = True Then
                             Dim Led As Integer = 0
@@ -264,7 +266,7 @@ Class MyWin_Visualization_SpecializedCharts_Predefined_RangeCharts_FromMoreSerie
                                 If Not TempValue2 = 0 Then
                                     Led = p
                                     'Do grafu..
-                                    myChart.Series.Item(i).Points.AddXY(Datum, TempValue1, TempValue2)
+                                    myChart.Series.Item(SeriesIndex).Points.AddXY(Datum, TempValue1, TempValue2)
                                 End If
                             Next
                         Else
