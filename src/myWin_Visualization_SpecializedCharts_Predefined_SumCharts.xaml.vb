@@ -107,11 +107,11 @@ Class myWin_Visualization_SpecializedCharts_Predefined_SumCharts
                         minStep = My.Application.MyDocuments(dID(i)).Document.Rows(1)(0) - My.Application.MyDocuments(dID(i)).Document.Rows(0)(0)
                     End If
                     For j = 0 To My.Application.MyDocuments(dID(i)).Document.Rows.Count - 1
-                        If j < My.Application.MyDocuments(dID(i)).Document.Rows.Count - 2 Then
-                            ' Only positive gaps may lower minStep. Duplicate or descending
-                            ' timestamps would otherwise give a zero or negative step, and the
-                            ' timeline loop below would never end.
-                            If minStep > My.Application.MyDocuments(dID(i)).Document.Rows(j + 1)(0) - My.Application.MyDocuments(dID(i)).Document.Rows(j)(0) And My.Application.MyDocuments(dID(i)).Document.Rows(j + 1)(0) - My.Application.MyDocuments(dID(i)).Document.Rows(j)(0) > TimeSpan.Zero Then
+                        If j < My.Application.MyDocuments(dID(i)).Document.Rows.Count - 1 Then
+                            ' Only positive gaps may lower minStep, and one replaces a seed that is
+                            ' zero or negative. Duplicate or descending timestamps would otherwise
+                            ' give such a step, and the timeline loop below would never end.
+                            If (minStep <= TimeSpan.Zero Or minStep > My.Application.MyDocuments(dID(i)).Document.Rows(j + 1)(0) - My.Application.MyDocuments(dID(i)).Document.Rows(j)(0)) And My.Application.MyDocuments(dID(i)).Document.Rows(j + 1)(0) - My.Application.MyDocuments(dID(i)).Document.Rows(j)(0) > TimeSpan.Zero Then
                                 minStep = My.Application.MyDocuments(dID(i)).Document.Rows(j + 1)(0) - My.Application.MyDocuments(dID(i)).Document.Rows(j)(0)
                             End If
                         End If
