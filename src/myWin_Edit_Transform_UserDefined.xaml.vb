@@ -503,10 +503,10 @@ Public Class myWin_Edit_Transform_UserDefined
 
             Dim pomType As String = ""
 
-            ' The type label comes from the gap between the first two new rows. 7 days means
-            ' Weekly and 1 day means Daily. Every other step, including 1 hour, is labelled
-            ' Hourly.
-            Dim pomDT As TimeSpan = pomNewDocument.Rows(1).Item(0) - pomNewDocument.Rows(0).Item(0)
+            ' The type label comes from the new step, which is also the gap between the new rows
+            ' when there are two or more. 7 days means Weekly and 1 day means Daily. Every other
+            ' step, including 1 hour, is labelled Hourly.
+            Dim pomDT As TimeSpan = lbl_ResultTimeSpan.Content
             If pomDT.TotalDays = 7 Then
                 pomType = "Weekly"
             ElseIf pomDT.TotalDays = 1 Then
