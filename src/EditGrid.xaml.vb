@@ -98,17 +98,17 @@ Public Class EditGrid
                         Dim _hod As Decimal
 
                         If Not IsNothing(NovaZostava(0).TrimStart) And Not IsNothing(NovaZostava(1).TrimStart) Then
-                            ' When a parse fails, the row is still added, with DateTime.MinValue
-                            ' as the date or 0 as the value.
-                            Date.TryParse(NovaZostava(0).TrimStart, _cas)
-                            Decimal.TryParse(NovaZostava(1).TrimStart, _hod)
+                            ' A line whose date does not parse, such as a header, is left out. A
+                            ' value that does not parse leaves the cell empty.
+                            Dim _casParsed As Boolean = Date.TryParse(NovaZostava(0).TrimStart, _cas)
+                            Dim _hodParsed As Boolean = Decimal.TryParse(NovaZostava(1).TrimStart, _hod)
 
-                            If Not IsNothing(_cas) Then
+                            If _casParsed Then
                                 row(0) = _cas
-                                If Not IsNothing(_hod) Then
+                                If _hodParsed Then
                                     row(1) = _hod
                                 Else
-                                    row(1) = Nothing
+                                    row(1) = DBNull.Value
                                 End If
                                 NovyDocument.Document.Rows.Add(row)
                             End If
@@ -146,9 +146,16 @@ Public Class EditGrid
             Dim _startDate As DateTime = Date_Start.Value
             Dim _endDate As DateTime = Date_End.Value
 
-            ' Each box must hold a whole number. Other text throws here, before any of the checks
-            ' below.
-            Dim _span As New TimeSpan(txt_Span_D.Text, txt_Span_H.Text, txt_Span_M.Text, txt_Span_S.Text)
+            ' Each box must hold a whole number. Other text, or an empty box, is reported here,
+            ' before any of the checks below.
+            Dim _span As TimeSpan
+            Try
+                _span = New TimeSpan(txt_Span_D.Text, txt_Span_H.Text, txt_Span_M.Text, txt_Span_S.Text)
+            Catch ex As Exception
+                MessageBox.Show(ex.Message, "Error", MessageBoxButton.OK, MessageBoxImage.Error)
+                Cursor = Cursors.Arrow
+                Exit Sub
+            End Try
 
             'Overenie či začína časová rada skôr ako končí
             If _startDate >= _endDate Then
@@ -291,11 +298,11 @@ Public Class EditGrid
 
     ''' <summary>
     ''' One wheel notch reports a Delta of 120, so each notch changes the value by 1, and the value
-    ''' never drops below 0. Text that is not a number throws in CInt.
+    ''' never drops below 0. An empty box or text that is not a number counts as 0.
     ''' </summary>
     Private Sub txt_Span_D_MouseWheel(sender As Object, e As System.Windows.Input.MouseWheelEventArgs) Handles txt_Span_D.MouseWheel
-        If CInt(txt_Span_D.Text) + (e.Delta / 120) > 0 Then
-            txt_Span_D.Text = CInt(txt_Span_D.Text) + (e.Delta / 120)
+        If CInt(Val(txt_Span_D.Text)) + (e.Delta / 120) > 0 Then
+            txt_Span_D.Text = CInt(Val(txt_Span_D.Text)) + (e.Delta / 120)
         Else
             txt_Span_D.Text = 0
         End If
@@ -314,8 +321,8 @@ Public Class EditGrid
     End Sub
 
     Private Sub txt_Span_H_MouseWheel(sender As Object, e As System.Windows.Input.MouseWheelEventArgs) Handles txt_Span_H.MouseWheel
-        If CInt(txt_Span_H.Text) + (e.Delta / 120) > 0 Then
-            txt_Span_H.Text = CInt(txt_Span_H.Text) + (e.Delta / 120)
+        If CInt(Val(txt_Span_H.Text)) + (e.Delta / 120) > 0 Then
+            txt_Span_H.Text = CInt(Val(txt_Span_H.Text)) + (e.Delta / 120)
         Else
             txt_Span_H.Text = 0
         End If
@@ -334,8 +341,8 @@ Public Class EditGrid
     End Sub
 
     Private Sub txt_Span_M_MouseWheel(sender As Object, e As System.Windows.Input.MouseWheelEventArgs) Handles txt_Span_M.MouseWheel
-        If CInt(txt_Span_M.Text) + (e.Delta / 120) > 0 Then
-            txt_Span_M.Text = CInt(txt_Span_M.Text) + (e.Delta / 120)
+        If CInt(Val(txt_Span_M.Text)) + (e.Delta / 120) > 0 Then
+            txt_Span_M.Text = CInt(Val(txt_Span_M.Text)) + (e.Delta / 120)
         Else
             txt_Span_M.Text = 0
         End If
@@ -354,8 +361,8 @@ Public Class EditGrid
     End Sub
 
     Private Sub txt_Span_S_MouseWheel(sender As Object, e As System.Windows.Input.MouseWheelEventArgs) Handles txt_Span_S.MouseWheel
-        If CInt(txt_Span_S.Text) + (e.Delta / 120) > 0 Then
-            txt_Span_S.Text = CInt(txt_Span_S.Text) + (e.Delta / 120)
+        If CInt(Val(txt_Span_S.Text)) + (e.Delta / 120) > 0 Then
+            txt_Span_S.Text = CInt(Val(txt_Span_S.Text)) + (e.Delta / 120)
         Else
             txt_Span_S.Text = 0
         End If
