@@ -261,9 +261,9 @@ Class MyWin_Visualization_SpecializedCharts_Predefined_RangeCharts_FromMoreSerie
                                         Exit For
                                     End If
                                 Next
-                                ' Zero doubles as "no match found", so a matched upper value of
-                                ' exactly 0 also drops the point.
-                                If Not TempValue2 = 0 Then
+                                ' The search stops before the end only on a match, so a matched
+                                ' upper value of 0 keeps its point too.
+                                If p < OriginDocumentUpper.Document.Rows.Count Then
                                     Led = p
                                     'Do grafu..
                                     myChart.Series.Item(SeriesIndex).Points.AddXY(Datum, TempValue1, TempValue2)
