@@ -111,8 +111,9 @@ Class myWin_Visualization_SpecializedCharts_Predefined_SumCharts
                             ' Only positive gaps may lower minStep, and one replaces a seed that is
                             ' zero or negative. Duplicate or descending timestamps would otherwise
                             ' give such a step, and the timeline loop below would never end.
-                            If (minStep <= TimeSpan.Zero Or minStep > My.Application.MyDocuments(dID(i)).Document.Rows(j + 1)(0) - My.Application.MyDocuments(dID(i)).Document.Rows(j)(0)) And My.Application.MyDocuments(dID(i)).Document.Rows(j + 1)(0) - My.Application.MyDocuments(dID(i)).Document.Rows(j)(0) > TimeSpan.Zero Then
-                                minStep = My.Application.MyDocuments(dID(i)).Document.Rows(j + 1)(0) - My.Application.MyDocuments(dID(i)).Document.Rows(j)(0)
+                            Dim gap As TimeSpan = My.Application.MyDocuments(dID(i)).Document.Rows(j + 1)(0) - My.Application.MyDocuments(dID(i)).Document.Rows(j)(0)
+                            If (minStep <= TimeSpan.Zero Or minStep > gap) And gap > TimeSpan.Zero Then
+                                minStep = gap
                             End If
                         End If
 
